@@ -1,0 +1,4 @@
+Partial Public Class WADCWControl
+    Inherits WADCWControlBase
+
+End Class
