@@ -101,7 +101,7 @@ Public Class WADctlMDItemPropertiesTable
         'clear XDoc
         Me.mXDoc = Nothing
         Dim xel As XmlElement = WADsBIXDoc.GetBIContextElement(litemel)
-        Dim oPreviousElement As XmlElement = WADBackendServices.WADPreviousNodeServices.getBIPreviousElement(xel)
+        Dim oPreviousElement As XmlElement = WADPreviousNodeServices.getBIPreviousElement(xel)
         Dim myInstance As wadconst.IWebTemplate = pageobjects.WebTemplateFactory.CurTemplate
         Dim myset As WADcParameterSet = WADcParameterSet.getParameterSet(xel, oPreviousElement, myInstance)
         'get the rootparameterinstance

@@ -1080,7 +1080,7 @@ Public Class WADsF4GUIServices
                 Case "COMMAND"
                     Dim lClip As Xml.XmlElement
                     If iDlg Is Nothing Then iDlg = Common.BExControls.BExWindowController.MainForm
-                    If WADdlgCommandSequence.Run(lPI, iDlg) <> WADdlgCommandSequence.EnumCommandEditResult.Cancel Then
+                    If WADdlgCommandSequence.Run(lPI, iDlg, Nothing) <> WADdlgCommandSequence.EnumCommandEditResult.Cancel Then
                         Dim lLRV(2) As Object
                         lLRV(0) = True
                         lLRV(1) = lClip

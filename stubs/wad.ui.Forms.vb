@@ -1,0 +1,89 @@
+' Stand-in for com.sap.bi.et.wad.ui.Forms (outside code that is not part of this project).
+Imports System
+Imports System.Xml
+Imports System.Collections
+
+Namespace com.sap.bi.et.wad.ui.Forms
+    Public Class AccessibleLabel
+        Inherits Global.System.Windows.Forms.Label
+    End Class
+    Public Class Button
+        Inherits Global.System.Windows.Forms.Button
+        Public WriteOnly Property Appearance As Syncfusion.Windows.Forms.ButtonAppearance
+            Set(value As Syncfusion.Windows.Forms.ButtonAppearance)
+                Throw New NotImplementedException()
+            End Set
+        End Property
+        Public WriteOnly Property ComboEditBackColor As Global.System.Drawing.Color
+            Set(value As Global.System.Drawing.Color)
+                Throw New NotImplementedException()
+            End Set
+        End Property
+        Public WriteOnly Property UseVisualStyle As Boolean
+            Set(value As Boolean)
+                Throw New NotImplementedException()
+            End Set
+        End Property
+        Public WriteOnly Property IsMouseDown As Boolean
+            Set(value As Boolean)
+                Throw New NotImplementedException()
+            End Set
+        End Property
+    End Class
+    Public Class ColumnHeader
+        Inherits Global.System.Windows.Forms.ColumnHeader
+    End Class
+    Public Class DataGrid
+        Inherits Global.System.Windows.Forms.DataGrid
+    End Class
+    Public Class DataGridTableStyle
+        Inherits Global.System.Windows.Forms.DataGridTableStyle
+    End Class
+    Public Class DataGridTextBoxColumn
+        Inherits Global.System.Windows.Forms.DataGridTextBoxColumn
+    End Class
+    Public Class Form
+        Inherits Global.System.Windows.Forms.Form
+    End Class
+    Public Class GroupBox
+        Inherits Global.System.Windows.Forms.GroupBox
+    End Class
+    Public Class HelpProvider
+        Inherits Global.System.Windows.Forms.HelpProvider
+    End Class
+    Public Class Label
+        Inherits Global.System.Windows.Forms.Label
+    End Class
+    Public Class ListView
+        Inherits Global.System.Windows.Forms.ListView
+    End Class
+    Public Class ListViewItem
+        Inherits Global.System.Windows.Forms.ListViewItem
+        Public Sub New(items As String(), imageIndex As Integer)
+        End Sub
+    End Class
+    Public Class Panel
+        Inherits Global.System.Windows.Forms.Panel
+    End Class
+    Public Class PictureBox
+        Inherits Global.System.Windows.Forms.PictureBox
+    End Class
+    Public Class RadioButton
+        Inherits Global.System.Windows.Forms.RadioButton
+    End Class
+    Public Class TabControl
+        Inherits Global.System.Windows.Forms.TabControl
+    End Class
+    Public Class TabPage
+        Inherits Global.System.Windows.Forms.TabPage
+    End Class
+    Public Class TextBox
+        Inherits Global.System.Windows.Forms.TextBox
+    End Class
+    Public Class TreeView
+        Inherits Global.System.Windows.Forms.TreeView
+    End Class
+    Public Class UserControl
+        Inherits Global.System.Windows.Forms.UserControl
+    End Class
+End Namespace
