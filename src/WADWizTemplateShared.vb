@@ -136,7 +136,14 @@ Public Class WADWizTemplateShared
     End Sub
 
     Public Shared Function LoadTemplate(ByVal iFileName As String, ByRef iErrMsg As String) As WebTemplate
-       
+        Try
+            Dim lTemplate As WebTemplate = msTemplateFactory.CreateNewTemplate(False, "", "")
+            lTemplate.SetXMLFromStringDirect(File.ReadAllText(iFileName))
+            Return lTemplate
+        Catch ex As Exception
+            iErrMsg = ex.Message
+            Return Nothing
+        End Try
     End Function
 
     ' following are helper functions which are evil hacks to make the pattern/wizard merger work as intended
@@ -246,6 +253,13 @@ Public Class WADWizTemplateShared
                                             ByVal iFileName As String, _
                                             ByRef EMessage As String, _
                                             Optional ByVal iToBW As Boolean = False) As Boolean
+        Try
+            BExFileServices.StringToFileFN(iFileName, iWorksetPage.ValidDocumentText)
+            Return True
+        Catch ex As Exception
+            EMessage = ex.Message
+            Return False
+        End Try
     End Function
 
     Private Shared Function GetOutputGenerator(ByVal iType As String) As String

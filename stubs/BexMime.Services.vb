@@ -1,16 +1,34 @@
 ' Stand-in for BexMime.Services (outside code that is not part of this project).
+' A file of the backend replacement's MIME repository (stubs/data/backend/mime = /sap/bw/Mime).
 Imports System
 Imports System.Xml
 Imports System.Collections
+Imports System.IO
 
 Namespace BexMime.Services
     Public Class BExMimeFile
-        Public Sub DumpImageToFile(iDirectory As String)
-            Throw New NotImplementedException()
+        Friend Const cMimeRoot As String = "/sap/bw/Mime/"
+        Private ReadOnly mRelPath As String
+
+        ''' <summary>iRelPath: the path below the repository root, with "/".</summary>
+        Friend Sub New(ByVal iRelPath As String)
+            mRelPath = iRelPath.Trim("/"c)
         End Sub
+        Friend ReadOnly Property LocalFile As String
+            Get
+                Return BackendData.BackendPath("mime", mRelPath.Replace("/"c, Path.DirectorySeparatorChar))
+            End Get
+        End Property
+        ''' <summary>Writes the file into the folder (created when missing).</summary>
+        Public Sub DumpImageToFile(iDirectory As String)
+            Dim lDir As String = iDirectory.Replace("\"c, Path.DirectorySeparatorChar).Replace("/"c, Path.DirectorySeparatorChar)
+            Directory.CreateDirectory(lDir)
+            File.Copy(LocalFile, Path.Combine(lDir, Path.GetFileName(LocalFile)), True)
+        End Sub
+        ''' <summary>The file's full path in the MIME repository, e.g. /sap/bw/Mime/Customer/Images/logo.gif.</summary>
         Public ReadOnly Property FullMimePath As String
             Get
-                Throw New NotImplementedException()
+                Return cMimeRoot & mRelPath
             End Get
         End Property
     End Class

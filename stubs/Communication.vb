@@ -1,4 +1,5 @@
 ' Stand-in for com.sap.bi.et.Communication (outside code that is not part of this project).
+' The connection is the backend replacement (stubs/data/backend); the RFC structures are plain data holders.
 Imports System
 Imports System.Xml
 Imports System.Collections
@@ -7,18 +8,21 @@ Namespace com.sap.bi.et.Communication
     Public Class BExSAPConnection
     End Class
     Public Class CommunicationFactory
+        Private Shared sRSWAD As New Global.com.sap.bi.et.Communication.RSWAD
+        ''' <summary>True while the backend replacement's catalog is present.</summary>
         Public Shared ReadOnly Property Connected As Boolean
             Get
-                Throw New NotImplementedException()
+                Return BackendData.IsConnected()
             End Get
         End Property
         Public Shared ReadOnly Property RSWAD As Global.com.sap.bi.et.Communication.RSWAD
             Get
-                Throw New NotImplementedException()
+                Return sRSWAD
             End Get
         End Property
+        ''' <summary>Prepares the function groups ahead of use: here the catalog is read once.</summary>
         Public Shared Sub Prepare(iGroups As Global.com.sap.bi.et.Communication.CommunicationFactory.EnumFuncGroup(), iPriority As Global.System.Threading.ThreadPriority)
-            Throw New NotImplementedException()
+            If Connected Then BackendData.Catalog()
         End Sub
         Public Enum EnumFuncGroup
             LL
@@ -26,12 +30,14 @@ Namespace com.sap.bi.et.Communication
         End Enum
     End Class
     Public Class RRXWS
+        ''' <summary>A table of parameter rows.</summary>
         Public Class RSWEBPUB_T_PARAMETER
+            Inherits Generic.List(Of Global.com.sap.bi.et.Communication.RRXWS.RSWEBPUB_S_PARAMETER)
             Public Function CreateNewRow() As Global.com.sap.bi.et.Communication.RRXWS.RSWEBPUB_S_PARAMETER
-                Throw New NotImplementedException()
+                Return New RSWEBPUB_S_PARAMETER
             End Function
-            Public Sub Add(iRow As Global.com.sap.bi.et.Communication.RRXWS.RSWEBPUB_S_PARAMETER)
-                Throw New NotImplementedException()
+            Public Shadows Sub Add(iRow As Global.com.sap.bi.et.Communication.RRXWS.RSWEBPUB_S_PARAMETER)
+                MyBase.Add(iRow)
             End Sub
         End Class
         Public Class RSWEBPUB_S_PARAMETER
@@ -51,8 +57,12 @@ Namespace com.sap.bi.et.Communication
         End Class
     End Class
     Public Class RSWAD
+        ''' <summary>Value help of planning functions: the backend replacement offers none and says so.</summary>
         Public Sub RSWAD_PF_WEBPUBGETVH(ATR_WEBTEMPLATE As String, CONTEXT As String, ITEMPARAMS As Global.com.sap.bi.et.Communication.RSWAD.RSZWMD_X_ITEMPARAM, TARGETTREE As String, VALUE_REQUEST_TYPE As String, TEMPLATENAME As String, ByRef DATA As String, ByRef ERRORTEXT As String, ByRef ATR_TREE_DATA As String, ByRef RETURNCODE As Integer, PARAM As Global.com.sap.bi.et.Communication.RSWAD.RSWEBPUB_T_PARAMETER, ATR_F4 As Global.com.sap.bi.et.Communication.RSWAD.RSWEBPUB_T_ATR_F4, DATA_SEL_HTML As Global.com.sap.bi.et.Communication.RSWAD.RRXW3THTML, MSG_TAB As Global.com.sap.bi.et.Communication.RSWAD.BICS_PROV_T_MESSAGE)
-            Throw New NotImplementedException()
+            DATA = ""
+            ATR_TREE_DATA = ""
+            ERRORTEXT = "No value help for parameter " & If(ITEMPARAMS Is Nothing, "", ITEMPARAMS.PARAMNAME) & " of planning functions on this backend."
+            RETURNCODE = 4
         End Sub
         Public Class RSWEBPUB_T_PARAMETER
         End Class

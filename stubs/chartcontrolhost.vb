@@ -6,7 +6,7 @@ Imports System.Collections
 Namespace chartcontrolhost
     Public Class WADChartControlHost
         Public Shared Function obtainInterface() As Global.com.sap.bi.et.wad.hosted.IWADHostedForm
-            Throw New NotImplementedException()
+            Return New Global.com.sap.bi.et.wad.hosted.WADHostedCustomizingEditor("CHART_CUSTOMIZING", "Chart editor")
         End Function
     End Class
 End Namespace

@@ -6,7 +6,7 @@ Imports System.Collections
 Namespace rdcontrolhost
     Public Class WADHostFactory
         Public Shared Function obtainInterface() As Global.com.sap.bi.et.wad.hosted.IWADHostedForm
-            Throw New NotImplementedException()
+            Return New Global.com.sap.bi.et.wad.hosted.WADHostedCustomizingEditor("REPORT_CUSTOMIZING", "Report editor")
         End Function
     End Class
 End Namespace

@@ -5,9 +5,13 @@ Imports System.Collections
 
 Namespace com.sap.bi.et.wad.WADComponentModel
     Public Class TagListFile
+        ''' <summary>
+        ''' The tag list: the page's BI tags with the label the compact command form gives them
+        ''' (data/rules/TagList.xml).
+        ''' </summary>
         Public Shared ReadOnly Property TagListFileLocation As String
             Get
-                Throw New NotImplementedException()
+                Return StubData.DataPath("rules", "TagList.xml")
             End Get
         End Property
     End Class

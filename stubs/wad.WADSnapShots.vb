@@ -1,23 +1,33 @@
 ' Stand-in for com.sap.bi.et.wad.WADSnapShots (outside code that is not part of this project).
+' Undo steps: a snapshot keeps the template's document text, its kind and description.
 Imports System
 Imports System.Xml
 Imports System.Collections
 
 Namespace com.sap.bi.et.wad.WADSnapShots
     Public Class Inferred_UDSnapshot
+        Friend Kind As String
+        Friend Description As String
+        Friend DocumentText As String
     End Class
     Public Class UDConst
         Public Shared ReadOnly Property cInputAllocation As String
             Get
-                Throw New NotImplementedException()
+                Return "INPUT_ALLOCATION"
             End Get
         End Property
     End Class
     Public Class UDController
+        ''' <summary>The steps stored through the templates of the factory that uses this controller.</summary>
+        Friend ReadOnly Steps As New Generic.List(Of Inferred_UDSnapshot)
         Public Sub New()
         End Sub
         Public Shared Function MakeNewSnapshot(iTemplate As Global.com.sap.bi.et.wad.pageobjects.WebTemplate, iKind As String, iDescription As String) As Global.com.sap.bi.et.wad.WADSnapShots.Inferred_UDSnapshot
-            Throw New NotImplementedException()
+            Dim lSnap As New Inferred_UDSnapshot
+            lSnap.Kind = iKind
+            lSnap.Description = iDescription
+            lSnap.DocumentText = iTemplate.XML.OuterXml
+            Return lSnap
         End Function
     End Class
 End Namespace

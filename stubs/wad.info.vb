@@ -1,4 +1,5 @@
 ' Stand-in for com.sap.bi.et.wad.info (outside code that is not part of this project).
+' The backend's release level comes from the backend replacement's catalog (stubs/data/backend).
 Imports System
 Imports System.Xml
 Imports System.Collections
@@ -7,17 +8,17 @@ Namespace com.sap.bi.et.wad.info
     Public Class Backend
         Public Shared ReadOnly Property isMinimumSP10 As Boolean
             Get
-                Throw New NotImplementedException()
+                Return BackendData.ReleaseLevel() >= 10
             End Get
         End Property
         Public Shared ReadOnly Property isMinimumSP12 As Boolean
             Get
-                Throw New NotImplementedException()
+                Return BackendData.ReleaseLevel() >= 12
             End Get
         End Property
         Public Shared ReadOnly Property isMinimumSP13 As Boolean
             Get
-                Throw New NotImplementedException()
+                Return BackendData.ReleaseLevel() >= 13
             End Get
         End Property
     End Class

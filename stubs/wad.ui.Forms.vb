@@ -9,24 +9,30 @@ Namespace com.sap.bi.et.wad.ui.Forms
     End Class
     Public Class Button
         Inherits Global.System.Windows.Forms.Button
+        ' The designer-set look of the button is kept as it was set; the drawing is the plain
+        ' Windows Forms button's.
+        Private mAppearance As Syncfusion.Windows.Forms.ButtonAppearance
+        Private mComboEditBackColor As Global.System.Drawing.Color
+        Private mUseVisualStyle As Boolean
+        Private mIsMouseDown As Boolean
         Public WriteOnly Property Appearance As Syncfusion.Windows.Forms.ButtonAppearance
             Set(value As Syncfusion.Windows.Forms.ButtonAppearance)
-                Throw New NotImplementedException()
+                mAppearance = value
             End Set
         End Property
         Public WriteOnly Property ComboEditBackColor As Global.System.Drawing.Color
             Set(value As Global.System.Drawing.Color)
-                Throw New NotImplementedException()
+                mComboEditBackColor = value
             End Set
         End Property
         Public WriteOnly Property UseVisualStyle As Boolean
             Set(value As Boolean)
-                Throw New NotImplementedException()
+                mUseVisualStyle = value
             End Set
         End Property
         Public WriteOnly Property IsMouseDown As Boolean
             Set(value As Boolean)
-                Throw New NotImplementedException()
+                mIsMouseDown = value
             End Set
         End Property
     End Class
@@ -60,6 +66,7 @@ Namespace com.sap.bi.et.wad.ui.Forms
     Public Class ListViewItem
         Inherits Global.System.Windows.Forms.ListViewItem
         Public Sub New(items As String(), imageIndex As Integer)
+            MyBase.New(items, imageIndex)
         End Sub
     End Class
     Public Class Panel
