@@ -6,7 +6,7 @@ Imports com.sap.bi.et.wad.wiz
 ''' The example's main window: keeps the sample web template current and offers one button a job;
 ''' each job shows what came back in the result box.
 ''' </summary>
-Public Class MainForm
+Partial Public Class MainForm
     Inherits Form
 
     Private ReadOnly pnlJobs As New FlowLayoutPanel With {.Dock = DockStyle.Left, .Width = 260, .AutoScroll = True, .FlowDirection = FlowDirection.TopDown, .WrapContents = False}
@@ -19,6 +19,12 @@ Public Class MainForm
         Controls.Add(pnlJobs)
         LoadSample()
         AddBuildJobs()
+        AddCommandJobs()
+        AddTextJobs()
+        AddItemJobs()
+        AddTemplateJobs()
+        AddF4Jobs()
+        AddParameterJobs()
     End Sub
 
     ''' <summary>The sample web template, made the current template.</summary>
