@@ -17,6 +17,7 @@ Partial Public Class MainForm
         Size = New Size(1000, 700)
         Controls.Add(txtResult)
         Controls.Add(pnlJobs)
+        AddHandler pnlJobs.Scroll, Sub() pnlJobs.Invalidate(True) ' Mono leaves buttons scrolled into view undrawn
         LoadSample()
         AddBuildJobs()
         AddCommandJobs()

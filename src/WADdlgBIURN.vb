@@ -27,7 +27,7 @@ Public Class WADdlgBIURN
         btnEditCommand.ImageList = SmallImageList
         btnEditCommand.ImageIndex = WADImages.IconIndex_bicommand
         btnEditCommand.Text = ""
-        txtCommand.Text = ""
+        If Not rbnCommand.Checked Then txtCommand.Text = "" ' SetParentNode ran before: keep the command it shows
 
         ' Below SP12 the Mime path can't be browsed. Only an existing value is shown.
         If Backend.isMinimumSP12 = False Then
@@ -153,6 +153,7 @@ Public Class WADdlgBIURN
 
         If rbnURL.Checked Then
             txtURLDirect.Enabled = True
+            rbnCommand.Checked = False
         Else
             txtURLDirect.Enabled = False
         End If
@@ -161,6 +162,7 @@ Public Class WADdlgBIURN
 
         If rbnMime.Checked Then
             txtMime.Enabled = True
+            rbnCommand.Checked = False
         Else
             txtMime.Enabled = False
         End If
@@ -169,6 +171,9 @@ Public Class WADdlgBIURN
     Private Sub rbnCommand_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbnCommand.CheckedChanged
 
         If rbnCommand.Checked Then
+            ' rbnCommand is outside grpType: the other choices are cleared here.
+            rbnURL.Checked = False
+            rbnMime.Checked = False
             txtCommand.Enabled = True
             btnEditCommand.Enabled = True
         Else

@@ -17,6 +17,9 @@ Partial Class WADdlgEditXML
     Friend WithEvents btnOK As ui.Forms.Button
     Friend WithEvents btnCancel As ui.Forms.Button
     Friend WithEvents txtXML As ui.Forms.TextBox
+    Friend WithEvents pnlTop As ui.Forms.Panel
+    Friend WithEvents txtTopName As ui.Forms.AccessibleLabel
+    Friend WithEvents txtTopDescription As ui.Forms.AccessibleLabel
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
@@ -24,7 +27,11 @@ Partial Class WADdlgEditXML
         Me.btnOK = New ui.Forms.Button
         Me.btnCancel = New ui.Forms.Button
         Me.txtXML = New ui.Forms.TextBox
+        Me.pnlTop = New ui.Forms.Panel
+        Me.txtTopName = New ui.Forms.AccessibleLabel
+        Me.txtTopDescription = New ui.Forms.AccessibleLabel
         Me.pnlBottom.SuspendLayout()
+        Me.pnlTop.SuspendLayout()
         Me.SuspendLayout()
         '
         'pnlBottom
@@ -52,6 +59,31 @@ Partial Class WADdlgEditXML
         Me.btnCancel.Size = New System.Drawing.Size(90, 22)
         Me.btnCancel.Text = "Cancel"
         '
+        'pnlTop
+        '
+        Me.pnlTop.BackColor = System.Drawing.SystemColors.Window
+        Me.pnlTop.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.pnlTop.Controls.Add(Me.txtTopName)
+        Me.pnlTop.Controls.Add(Me.txtTopDescription)
+        Me.pnlTop.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlTop.Name = "pnlTop"
+        Me.pnlTop.Size = New System.Drawing.Size(584, 56)
+        '
+        'txtTopName
+        '
+        Me.txtTopName.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold)
+        Me.txtTopName.Location = New System.Drawing.Point(20, 5)
+        Me.txtTopName.Name = "txtTopName"
+        Me.txtTopName.Size = New System.Drawing.Size(540, 20)
+        Me.txtTopName.Text = "Edit XML"
+        '
+        'txtTopDescription
+        '
+        Me.txtTopDescription.Location = New System.Drawing.Point(40, 27)
+        Me.txtTopDescription.Name = "txtTopDescription"
+        Me.txtTopDescription.Size = New System.Drawing.Size(520, 22)
+        Me.txtTopDescription.Text = "Edit the XML text. OK accepts well-formed XML only."
+        '
         'txtXML
         '
         Me.txtXML.AcceptsReturn = True
@@ -69,11 +101,13 @@ Partial Class WADdlgEditXML
         Me.ClientSize = New System.Drawing.Size(584, 402)
         Me.Controls.Add(Me.txtXML)
         Me.Controls.Add(Me.pnlBottom)
+        Me.Controls.Add(Me.pnlTop)
         Me.Name = "WADdlgEditXML"
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "Edit XML"
         Me.pnlBottom.ResumeLayout(False)
+        Me.pnlTop.ResumeLayout(False)
         Me.ResumeLayout(False)
         Me.PerformLayout()
     End Sub

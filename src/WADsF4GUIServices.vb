@@ -814,7 +814,7 @@ Public Class WADsF4GUIServices
 
         If iDlg Is Nothing Then iDlg = Common.BExControls.BExWindowController.MainForm
 
-        Dim lPI As WADServices.WADcParameterInstance = CType(iOld(2), WADServices.WADcParameterInstance)
+        Dim lPI As WADServices.WADcParameterInstance = TryCast(iOld(2), WADServices.WADcParameterInstance)
         ' Two call shapes exist. "F4:PARAMINSTANCE" expects a WADcParameterInstance in iOld(2) and
         ' "F4:PARAM" expects an XmlElement there. A returned array means something changed.
         ' Nothing means cancel or no handler. Slot 0 is either the edited object or True.

@@ -52,6 +52,11 @@ Namespace com.sap.bi.et.common.BExTextsServices
                                             End If
                                             lForm.DialogResult = Global.System.Windows.Forms.DialogResult.OK
                                         End Sub
+                ' A key already in the pool shows its text in the language, to be changed.
+                AddHandler txtKey.TextChanged, Sub()
+                                                   Dim lRows As Global.System.Data.DataRow() = DTABEXTexts.Select("KEY='" & txtKey.Text.Trim().Replace("'", "''") & "' AND LANGU='" & lLang & "'")
+                                                   If lRows.Length > 0 Then txtText.Text = CStr(lRows(0)("TEXT"))
+                                               End Sub
                 lForm.Controls.AddRange(New Global.System.Windows.Forms.Control() {lblKey, txtKey, lblText, txtText, btnOK, btnCancel})
                 lForm.AcceptButton = btnOK
                 lForm.CancelButton = btnCancel

@@ -134,7 +134,9 @@ Namespace com.sap.bi.et.common
             If Not String.IsNullOrEmpty(lDir) Then Directory.CreateDirectory(lDir)
             File.WriteAllText(lName, If(iContent, ""), New Text.UTF8Encoding(False))
         End Sub
-        ''' <summary>Starts the command with the arguments, waits up to the timeout when asked; a command that cannot start is traced.</summary>
+        ''' <summary>Starts the command with the arguments, waits up to the timeout when asked; a command that
+        ''' cannot start is traced, and when its argument is a file (e.g. notepad on a file) the file is shown
+        ''' in a plain read-only text window instead.</summary>
         Public Shared Sub ExecuteBatchFN(iCommand As String, iArguments As String, iWait As Boolean, iTimeoutMs As Integer)
             Try
                 Using lProcess As Diagnostics.Process = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo(iCommand, If(iArguments, "")) With {.UseShellExecute = False})
@@ -142,6 +144,14 @@ Namespace com.sap.bi.et.common
                 End Using
             Catch ex As Exception
                 appl.Log.Trace.Fail("could not run " & iCommand & " " & iArguments, ex.Message)
+                If Not File.Exists(Normalize(iArguments)) Then Return
+                Dim lView As New Global.System.Windows.Forms.Form With {.Text = iArguments, .Size = New Size(700, 500), .ShowInTaskbar = False}
+                lView.Controls.Add(New Global.System.Windows.Forms.TextBox With {.Dock = Global.System.Windows.Forms.DockStyle.Fill, .Multiline = True, .ReadOnly = True, .ScrollBars = Global.System.Windows.Forms.ScrollBars.Vertical, .Text = File.ReadAllText(Normalize(iArguments)).Replace(vbLf, vbCrLf).Replace(vbCr & vbCrLf, vbCrLf)})
+                Dim lClose As New Global.System.Windows.Forms.Button With {.Text = "Close", .Dock = Global.System.Windows.Forms.DockStyle.Bottom, .DialogResult = Global.System.Windows.Forms.DialogResult.Cancel}
+                AddHandler lClose.Click, Sub() lView.Close()
+                lView.Controls.Add(lClose)
+                lView.CancelButton = lClose
+                If iWait Then lView.ShowDialog() : lView.Dispose() Else lView.Show()
             End Try
         End Sub
         ''' <summary>Backslashes as the platform's separator.</summary>
@@ -204,9 +214,10 @@ Namespace com.sap.bi.et.common
         Friend Const cIconInfo As Integer = 2
         Friend Const cIconWarning As Integer = 3
         Friend Const cIconError As Integer = 4
-        ' move down / up buttons of the command sequence
-        Private Const cIconDown As Integer = 540
-        Private Const cIconUp As Integer = 541
+        ' move buttons of the command sequence: 540 on btnMvDown (the upper one, moves a command
+        ' toward the start of the list) points up, 541 on btnMvUp (the lower one) points down
+        Private Const cIconDown As Integer = 541
+        Private Const cIconUp As Integer = 540
 
         Public Shared ReadOnly Property SmallImageList As Global.System.Windows.Forms.ImageList
             Get

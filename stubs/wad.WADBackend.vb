@@ -289,13 +289,14 @@ Namespace com.sap.bi.et.wad.WADBackend
             aText = lText
             Return True
         End Function
-        ''' <summary>The object type of an open-dialog code (VW view, HT template, SO filter, and the codes
-        ''' of BExObjectConversions); an unknown code throws.</summary>
+        ''' <summary>The object type of an open-dialog code (VW view, HT template, SO filter, IT infoprovider,
+        ''' and the codes of BExObjectConversions); a code of no object type here (e.g. MA, ERPT) throws.</summary>
         Public Shared Function String2ObjType(iType As String) As Global.com.sap.bi.et.common.BExObjects.BExObjectType
             Select Case If(iType, "").Trim().ToUpperInvariant()
                 Case "VW" : Return BExObjectType.QueryView
                 Case "HT" : Return BExObjectType.WebTemplate
                 Case "SO" : Return BExObjectType.Filter
+                Case "IT" : Return BExObjectType.InfoProvider
             End Select
             Return BExObjectConversions.ObjTypeString2ObjectType(iType)
         End Function

@@ -215,6 +215,8 @@ Namespace com.sap.bi.et.wad.pageobjects
         Friend Sub New(ByVal iController As Global.com.sap.bi.et.wad.WADSnapShots.UDController, ByVal iXML As String, ByVal iIsNew As Boolean, ByVal iTypeName As String, ByVal iTechName As String, ByVal iText As String)
             mController = iController
             mXML.LoadXml(iXML)
+            ' The designer's page document starts with its root element (callers read XML.FirstChild as the root).
+            If TypeOf mXML.FirstChild Is XmlDeclaration Then mXML.RemoveChild(mXML.FirstChild)
             mIsNew = iIsNew
             mTypeName = If(iTypeName, "")
             mTechName = If(iTechName, "")
@@ -324,6 +326,7 @@ Namespace com.sap.bi.et.wad.pageobjects
         ''' <summary>Replaces the page's document by the given text (the same document object).</summary>
         Public Sub SetXMLFromStringDirect(iXML As String)
             mXML.LoadXml(iXML)
+            If TypeOf mXML.FirstChild Is XmlDeclaration Then mXML.RemoveChild(mXML.FirstChild)
             mTexts = Nothing
         End Sub
         ''' <summary>The page's data provider of that name, Nothing when there is none.</summary>

@@ -14,7 +14,8 @@ Namespace com.sap.bi.et.wad.prop3
     Public Class WADctlPropertiesTable
         Inherits Global.System.Windows.Forms.UserControl
         Private WithEvents mList As New ListView()
-        Private WithEvents mValueBox As New Global.System.Windows.Forms.TextBox()
+        Private WithEvents mValueBox As New ValueBox()
+        Private mEditing As WADcParameterInstance
         Private WithEvents mApply As New Global.System.Windows.Forms.Button()
         Private mRoot As WADcParameterInstance
         Private mInclude As String()
@@ -57,11 +58,13 @@ Namespace com.sap.bi.et.wad.prop3
 
         Public Sub SetRootParameter(iRoot As Global.com.sap.bi.et.wad.WADServices.WADcParameterInstance, iArg2 As Integer, iArg3 As Integer)
             mRoot = iRoot
+            mEditing = Nothing
             Rebuild()
         End Sub
 
         Public Sub ClearScreen()
             mRoot = Nothing
+            mEditing = Nothing
             mList.Items.Clear()
             mValueBox.Text = String.Empty
         End Sub
@@ -110,7 +113,8 @@ Namespace com.sap.bi.et.wad.prop3
 
         Private Sub mList_SelectedIndexChanged(sender As Object, e As EventArgs) Handles mList.SelectedIndexChanged
             If mList.SelectedItems.Count = 0 Then Exit Sub
-            mValueBox.Text = CType(mList.SelectedItems(0).Tag, WADcParameterInstance).Value
+            mEditing = CType(mList.SelectedItems(0).Tag, WADcParameterInstance)
+            mValueBox.Text = mEditing.Value
         End Sub
 
         Private Sub mApply_Click(sender As Object, e As EventArgs) Handles mApply.Click
@@ -118,6 +122,21 @@ Namespace com.sap.bi.et.wad.prop3
             CType(mList.SelectedItems(0).Tag, WADcParameterInstance).setValue(mValueBox.Text, mValueBox.Text)
             Rebuild()
         End Sub
+
+        ' Leaving the box with a changed text sets it, as a property grid does.
+        Private Sub mValueBox_Leave(sender As Object, e As EventArgs) Handles mValueBox.Leave
+            If mEditing Is Nothing OrElse mValueBox.Text = mEditing.Value Then Exit Sub
+            mEditing.setValue(mValueBox.Text, mValueBox.Text)
+            Rebuild()
+        End Sub
+
+        ' Enter in the value box sets the value (it does not press the dialog's default button).
+        Private Class ValueBox
+            Inherits Global.System.Windows.Forms.TextBox
+            Protected Overrides Function IsInputKey(keyData As Keys) As Boolean
+                Return keyData = Keys.Enter OrElse MyBase.IsInputKey(keyData)
+            End Function
+        End Class
 
         Private Sub mValueBox_KeyDown(sender As Object, e As KeyEventArgs) Handles mValueBox.KeyDown
             If e.KeyCode = Keys.Enter Then

@@ -104,7 +104,8 @@ Namespace com.sap.bi.et.wad.ui.Controls
     ''' name: the text box's Name (the inputfieldname a validation error gives); caption: the label
     ''' (the name when missing); xpath: the target below the bi:pattern / bi:initialpattern element
     ''' (default bi:param[@name='NAME']/@value). Missing steps of the form prefix:name[@a='v'] and
-    ''' a last @attribute are created on write; an element target takes the text.
+    ''' a last @attribute are created on write; an element target takes the text. A box's text is
+    ''' written as the user changes it (like a binding), and all of them again by ValidateInput.
     ''' </summary>
     Public Class BExConfigurableControl
         Inherits Global.System.Windows.Forms.UserControl
@@ -112,6 +113,7 @@ Namespace com.sap.bi.et.wad.ui.Controls
         Private mXPaths As New Generic.List(Of String)
         Private mElement As XmlElement
         Private mNsMgr As XmlNamespaceManager
+        Private mLoading As Boolean
 
         Public Sub CreateControls(iPaneNode As XmlElement, iProcVars As Hashtable, iArg3 As Object)
             Controls.Clear()
@@ -137,6 +139,7 @@ Namespace com.sap.bi.et.wad.ui.Controls
                 lBox.Anchor = Global.System.Windows.Forms.AnchorStyles.Top Or Global.System.Windows.Forms.AnchorStyles.Left Or Global.System.Windows.Forms.AnchorStyles.Right
                 Controls.Add(lLabel)
                 Controls.Add(lBox)
+                AddHandler lBox.TextChanged, AddressOf BoxChanged
                 mBoxes.Add(lBox)
                 mXPaths.Add(lXPath)
                 lTop += 28
@@ -146,6 +149,7 @@ Namespace com.sap.bi.et.wad.ui.Controls
         Public Sub InitData(iNode As XmlElement, iNsMgr As XmlNamespaceManager, iFlag As Boolean)
             mElement = iNode
             mNsMgr = iNsMgr
+            mLoading = True
             For i As Integer = 0 To mBoxes.Count - 1
                 Dim lTarget As XmlNode = iNode.SelectSingleNode(mXPaths(i), iNsMgr)
                 If lTarget Is Nothing Then
@@ -156,19 +160,29 @@ Namespace com.sap.bi.et.wad.ui.Controls
                     mBoxes(i).Text = lTarget.Value
                 End If
             Next
+            mLoading = False
+        End Sub
+
+        Private Sub BoxChanged(sender As Object, e As EventArgs)
+            If mLoading OrElse mElement Is Nothing Then Exit Sub
+            WriteBox(mBoxes.IndexOf(CType(sender, Global.System.Windows.Forms.TextBox)))
         End Sub
 
         Public Sub ValidateInput()
             If mElement Is Nothing Then Exit Sub
             For i As Integer = 0 To mBoxes.Count - 1
-                Dim lTarget As XmlNode = mElement.SelectSingleNode(mXPaths(i), mNsMgr)
-                If lTarget Is Nothing Then lTarget = CreatePath(mElement, mXPaths(i))
-                If TypeOf lTarget Is XmlElement Then
-                    lTarget.InnerText = mBoxes(i).Text
-                Else
-                    lTarget.Value = mBoxes(i).Text
-                End If
+                WriteBox(i)
             Next
+        End Sub
+
+        Private Sub WriteBox(i As Integer)
+            Dim lTarget As XmlNode = mElement.SelectSingleNode(mXPaths(i), mNsMgr)
+            If lTarget Is Nothing Then lTarget = CreatePath(mElement, mXPaths(i))
+            If TypeOf lTarget Is XmlElement Then
+                lTarget.InnerText = mBoxes(i).Text
+            Else
+                lTarget.Value = mBoxes(i).Text
+            End If
         End Sub
 
         ' Creates the missing steps of a simple path (prefix:name[@a='v']... then @attr) below iNode.

@@ -35,12 +35,38 @@ Namespace com.sap.bi.et.wad.ui.Forms
                 mIsMouseDown = value
             End Set
         End Property
+        ' The designer's button draws its image in every style; the plain button leaves it out
+        ' with FlatStyle.System, so it is drawn here (centred).
+        Protected Overrides Sub OnPaint(e As Global.System.Windows.Forms.PaintEventArgs)
+            MyBase.OnPaint(e)
+            Dim lImage As Global.System.Drawing.Image = Image
+            If FlatStyle <> Global.System.Windows.Forms.FlatStyle.System OrElse lImage Is Nothing Then Exit Sub
+            Dim lX As Integer = (Width - lImage.Width) \ 2
+            Dim lY As Integer = (Height - lImage.Height) \ 2
+            If Enabled Then
+                e.Graphics.DrawImage(lImage, lX, lY)
+            Else
+                Global.System.Windows.Forms.ControlPaint.DrawImageDisabled(e.Graphics, lImage, lX, lY, BackColor)
+            End If
+        End Sub
     End Class
     Public Class ColumnHeader
         Inherits Global.System.Windows.Forms.ColumnHeader
     End Class
     Public Class DataGrid
         Inherits Global.System.Windows.Forms.DataGrid
+        ' Mono's grid keeps its current-cell guard set when a bound empty list gets its first row
+        ' (its position handler fails before the rows exist), after which no row can be chosen;
+        ' the guard is cleared when the user comes to the grid.
+        Private Shared ReadOnly sCellGuard As Global.System.Reflection.FieldInfo = GetType(Global.System.Windows.Forms.DataGrid).GetField("setting_current_cell", Global.System.Reflection.BindingFlags.NonPublic Or Global.System.Reflection.BindingFlags.Instance)
+        Protected Overrides Sub OnEnter(e As EventArgs)
+            If sCellGuard IsNot Nothing Then sCellGuard.SetValue(Me, False)
+            MyBase.OnEnter(e)
+        End Sub
+        Protected Overrides Sub OnMouseDown(e As Global.System.Windows.Forms.MouseEventArgs)
+            If sCellGuard IsNot Nothing Then sCellGuard.SetValue(Me, False)
+            MyBase.OnMouseDown(e)
+        End Sub
     End Class
     Public Class DataGridTableStyle
         Inherits Global.System.Windows.Forms.DataGridTableStyle

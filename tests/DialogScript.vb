@@ -77,4 +77,9 @@ Public Class DialogScript
         Dim lButton As Button = WADExample.MainForm.Descendants(iForm).OfType(Of Button)().First(Function(b) b.Name = iNameOrText OrElse b.Text.Replace("&", "") = iNameOrText)
         lButton.PerformClick()
     End Sub
+
+    ''' <summary>Double-clicks the control (raises its DoubleClick event) on what is selected in it.</summary>
+    Public Shared Sub DoubleClick(ByVal iControl As Control)
+        GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(iControl, New Object() {EventArgs.Empty})
+    End Sub
 End Class
