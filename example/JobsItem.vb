@@ -20,21 +20,21 @@ Partial Public Class MainForm
     Private Sub AddItemJobs()
         AddJob("J10 Maintain CHART_ITEM_1", Function()
                                                 Dim lItem As XmlElement = Find("//bi:item[@name='CHART_ITEM_1']")
-                                                Return WADdlgMaintainMItem.MaintainItem(lItem, Me) & vbCrLf & Pretty(lItem)
+                                                Return WADdlgMaintainMItem.MaintainItem(lItem, Me) & vbCrLf & IndentString(lItem)
                                             End Function)
         AddJob("J10 Maintain LINK_ITEM_1 (with parent)", Function()
                                                              Dim lItem As XmlElement = Find("//bi:item[@name='LINK_ITEM_1']")
-                                                             Return WADdlgMaintainMItem.MaintainItem(CType(lItem.ParentNode, XmlElement), lItem, Me) & vbCrLf & Pretty(lItem)
+                                                             Return WADdlgMaintainMItem.MaintainItem(CType(lItem.ParentNode, XmlElement), lItem, Me) & vbCrLf & IndentString(lItem)
                                                          End Function)
         AddJob("J10 Reusable item 0RWI_SALES_CHART", Function()
                                                              Dim lItem As XmlElement = ReusableItem("0RWI_SALES_CHART")
-                                                             Return WADdlgMaintainMItem.MaintainLibItem(lItem, Me) & vbCrLf & Pretty(lItem)
+                                                             Return WADdlgMaintainMItem.MaintainLibItem(lItem, Me) & vbCrLf & IndentString(lItem)
                                                          End Function)
         AddJob("J10 Run: new TEXT_ITEM into body", Function()
                                                        Dim lBody As XmlElement = Find("//h:body")
                                                        Dim lItem As XmlElement = NewItem("TEXT_ITEM")
                                                        Dim lOK As Boolean = WADdlgMaintainMItem.Run(lBody.OwnerDocument, lItem, lBody, Me)
-                                                       Return lOK & vbCrLf & "in the page: " & (lItem.ParentNode Is lBody) & vbCrLf & Pretty(lItem)
+                                                       Return lOK & vbCrLf & "in the page: " & (lItem.ParentNode Is lBody) & vbCrLf & IndentString(lItem)
                                                    End Function)
         AddJob("J11 Value help: CHARACTERISTIC", Function() PickAndShow(Find("//bi:item[@name='DROPDOWN_ITEM_1']//bi:param[@name='CHARACTERISTIC']")))
         AddJob("J11 Value help: LINK_ITEM_1 TARGET", Function() PickAndShow(ParamInstance(Find("//bi:item[@name='LINK_ITEM_1']"), "TARGET")))
@@ -57,7 +57,7 @@ Partial Public Class MainForm
         AddJob("J21 Previous node of the chosen node", Function()
                                                            Dim lNode As XmlElement = Find(sPreviousNodeChoices(lChoice.SelectedIndex, 1))
                                                            Dim lPrevious As XmlElement = WADPreviousNodeServices.getBIPreviousElement(lNode)
-                                                           Return "node: " & lNode.Name & " " & lNode.GetAttribute("name") & " (" & lNode.GetAttribute("type") & ")" & vbCrLf & "previous:" & vbCrLf & If(lPrevious Is Nothing, "(Nothing)", Pretty(lPrevious))
+                                                           Return "node: " & lNode.Name & " " & lNode.GetAttribute("name") & " (" & lNode.GetAttribute("type") & ")" & vbCrLf & "previous:" & vbCrLf & If(lPrevious Is Nothing, "(Nothing)", IndentString(lPrevious))
                                                        End Function)
 
         Dim lDisplay As New WADctlMessageDisplay With {.Dock = DockStyle.Bottom, .Height = 96, .Name = "ctlMessageDisplay"}
@@ -80,7 +80,7 @@ Partial Public Class MainForm
     Private Function PickAndShow(ByVal iParam As Object) As String
         Dim lPI As WADcParameterInstance = If(TypeOf iParam Is XmlElement, ParamInstance(CType(iParam, XmlElement)), CType(iParam, WADcParameterInstance))
         Dim lOK As Boolean = PickValueHelp(lPI)
-        Return lOK & vbCrLf & If(lPI.Node Is Nothing, "(no element)", Pretty(lPI.Node))
+        Return lOK & vbCrLf & If(lPI.Node Is Nothing, "(no element)", IndentString(lPI.Node))
     End Function
 
     ''' <summary>WADdlgValueHelpSelect.PickValueHelp (Friend: the designer reaches it through its F4 services).</summary>
@@ -126,14 +126,4 @@ Partial Public Class MainForm
         Return lText
     End Function
 
-    Private Shared Function Pretty(ByVal iNode As XmlNode) As String
-        Dim lDoc As New XmlDocument
-        lDoc.LoadXml(iNode.OuterXml)
-        Using lOut As New StringWriter
-            Using lWriter As XmlWriter = XmlWriter.Create(lOut, New XmlWriterSettings With {.Indent = True, .OmitXmlDeclaration = True})
-                lDoc.Save(lWriter)
-            End Using
-            Return lOut.ToString()
-        End Using
-    End Function
 End Class

@@ -17,12 +17,12 @@ Partial Public Class MainForm
         AddJob("J18 F4ServiceParam (instance)", Function()
                                                     Dim lPI As WADcParameterInstance = InstanceOf(Find(CStr(cmbParam.SelectedValue)))
                                                     Dim lResult As Object() = WADsF4GUIServices.F4ServiceParam(New Object() {"F4:PARAMINSTANCE", lPI.Value, lPI}, Me)
-                                                    Return Describe(lResult) & vbCrLf & IndentedXml(If(lPI.Node, lPI.ContextNode))
+                                                    Return Describe(lResult) & vbCrLf & IndentString(If(lPI.Node, lPI.ContextNode))
                                                 End Function)
         AddJob("J18 F4ServiceParam (F4:PARAM form)", Function()
                                                          Dim lParam As XmlElement = Find(CStr(cmbParam.SelectedValue))
                                                          Dim lResult As Object() = WADsF4GUIServices.F4ServiceParam(New Object() {"F4:PARAM", lParam.GetAttribute("value"), lParam}, Me)
-                                                         Return Describe(lResult) & vbCrLf & IndentedXml(lParam)
+                                                         Return Describe(lResult) & vbCrLf & IndentString(lParam)
                                                      End Function)
         AddJob("J17 Characteristic of DP_1's query", Function()
                                                          Dim lState As XmlElement = Find("//bi:data_provider[@name='DP_1']/bi:param[@name='INITIAL_STATE']")
@@ -34,7 +34,7 @@ Partial Public Class MainForm
                                                             Dim lItem As XmlElement = Find("//bi:item[@name='CHART_ITEM_1']")
                                                             Dim lCustom As Boolean = WADsF4GUIServices.isCustomDialogItem(lItem)
                                                             Dim lModified As Boolean = WADsF4GUIServices.CallCustomItemDialog(lItem, Me)
-                                                            Return "custom dialog item: " & lCustom & ", modified: " & lModified & vbCrLf & IndentedXml(lItem)
+                                                            Return "custom dialog item: " & lCustom & ", modified: " & lModified & vbCrLf & IndentString(lItem)
                                                         End Function)
         AddJob("J19 Selector on dropdown value", Function()
                                                            Dim lPI As WADcParameterInstance = InstanceOf(Find("//bi:item[@name='DROPDOWN_ITEM_1']//bi:param[@name='INITIAL_VALUE']"))
@@ -48,7 +48,7 @@ Partial Public Class MainForm
                                                            If lResult Is Nothing Then Return lText & vbCrLf & "Cancelled."
                                                            Dim lValue As String = WADSelectorHost.MapSelectorResultToParameterValue(lResult, lPI)
                                                            lPI.setValue(lValue, lValue)
-                                                           Return lText & vbCrLf & "value: " & lValue & vbCrLf & IndentedXml(lPI.Node)
+                                                           Return lText & vbCrLf & "value: " & lValue & vbCrLf & IndentString(lPI.Node)
                                                        End Function)
     End Sub
 
@@ -94,14 +94,6 @@ Partial Public Class MainForm
         Return ParamLabel(CType(iNode.ParentNode, XmlElement)) & "/" & If(iNode.LocalName = "command", iNode.GetAttribute("type"), iNode.GetAttribute("name")) & If(iNode.HasAttribute("index"), "[" & iNode.GetAttribute("index") & "]", "")
     End Function
 
-    ''' <summary>The node's XML, indented.</summary>
-    Private Shared Function IndentedXml(ByVal iNode As XmlNode) As String
-        Dim lText As New IO.StringWriter
-        Using lWriter As XmlWriter = XmlWriter.Create(lText, New XmlWriterSettings With {.Indent = True, .OmitXmlDeclaration = True, .ConformanceLevel = ConformanceLevel.Fragment})
-            iNode.WriteTo(lWriter)
-        End Using
-        Return lText.ToString()
-    End Function
 
     ''' <summary>The answer of an F4 service: Nothing (cancelled or no handler) or its entries.</summary>
     Public Shared Function Describe(ByVal iResult As Object()) As String

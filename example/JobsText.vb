@@ -26,17 +26,9 @@ Partial Public Class MainForm
         Dim lBefore = com.sap.bi.et.common.BExSB.BExSBMgr.LastMessage
         Dim lOK As Boolean = iDialog(lParam)
         Dim lTexts As XmlNode = Find("/bi:bisp/bi:localtexts")
-        Return lOK & vbCrLf & IndentedText(lParam.ParentNode) & vbCrLf & IndentedText(lTexts) & StatusLine(lBefore)
+        Return lOK & vbCrLf & IndentString(lParam.ParentNode) & vbCrLf & IndentString(lTexts) & StatusLine(lBefore)
     End Function
 
-    Private Shared Function IndentedText(ByVal iNode As XmlNode) As String
-        If iNode Is Nothing Then Return ""
-        Dim lText As New IO.StringWriter
-        Using lWriter As XmlWriter = XmlWriter.Create(lText, New XmlWriterSettings With {.Indent = True, .OmitXmlDeclaration = True, .ConformanceLevel = ConformanceLevel.Fragment})
-            iNode.WriteTo(lWriter)
-        End Using
-        Return lText.ToString()
-    End Function
 
     ''' <summary>The status bar's message when the job set one.</summary>
     Private Shared Function StatusLine(ByVal iBefore As Object) As String

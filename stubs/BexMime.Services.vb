@@ -1,4 +1,4 @@
-' Stand-in for BexMime.Services (outside code that is not part of this project).
+' Plain stand-in for the MIME repository's file object (BexMime.Services): a file the backend replacement holds under stubs/data/backend/mime.
 ' A file of the backend replacement's MIME repository (stubs/data/backend/mime = /sap/bw/Mime).
 Imports System
 Imports System.Xml

@@ -1,4 +1,4 @@
-' Stand-in for BexMime (outside code that is not part of this project).
+' Plain stand-in for the MIME repository browser (BexMime): a small form listing the backend replacement's MIME files.
 ' Plain MIME browser: a tree of the folders and files the backend replacement holds (stubs/data/backend/mime).
 Imports System
 Imports System.Xml

@@ -1,4 +1,4 @@
-' Stand-in for com.sap.bi.et.Communication (outside code that is not part of this project).
+' Stand-in for the backend connection layer (com.sap.bi.et.Communication): connected while the backend replacement's catalog is present; RFC structures as plain data holders.
 ' The connection is the backend replacement (stubs/data/backend); the RFC structures are plain data holders.
 Imports System
 Imports System.Xml

@@ -1,4 +1,4 @@
-' Stand-in for chartcontrolhost (outside code that is not part of this project).
+' Plain stand-in for the hosted chart editor (chartcontrolhost): a small form that edits the item's chart customizing.
 Imports System
 Imports System.Xml
 Imports System.Collections

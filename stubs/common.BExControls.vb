@@ -1,4 +1,4 @@
-' Stand-in for com.sap.bi.et.common.BExControls (outside code that is not part of this project).
+' Stand-in for the designer's shared controls (com.sap.bi.et.common.BExControls): highlighting, item interface, registry settings, the main window.
 Imports System
 Imports System.Xml
 Imports System.Collections

@@ -1,4 +1,4 @@
-' Stand-in for com.sap.bi.et.common.BExControls2 (outside code that is not part of this project).
+' Stand-in for the designer's combo items (com.sap.bi.et.common.BExControls2).
 Imports System
 Imports System.Xml
 Imports System.Collections

@@ -1,4 +1,4 @@
-' Stand-in for com.sap.bi.et.common.BExData (outside code that is not part of this project).
+' Stand-in for the designer's data helpers (com.sap.bi.et.common.BExData).
 Imports System
 Imports System.Xml
 Imports System.Collections

@@ -1,4 +1,4 @@
-' Stand-in for com.sap.bi.et.common.BExObjects (outside code that is not part of this project).
+' Stand-in for the backend object types and their codes (com.sap.bi.et.common.BExObjects).
 Imports System
 Imports System.Xml
 Imports System.Collections

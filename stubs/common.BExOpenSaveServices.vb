@@ -1,4 +1,4 @@
-' Stand-in for com.sap.bi.et.common.BExOpenSaveServices (outside code that is not part of this project).
+' Stand-in for the results of the designer's open dialog (com.sap.bi.et.common.BExOpenSaveServices).
 Imports System
 Imports System.Xml
 Imports System.Collections

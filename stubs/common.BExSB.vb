@@ -1,4 +1,4 @@
-' Stand-in for com.sap.bi.et.common.BExSB (outside code that is not part of this project).
+' Plain stand-in for the designer's status bar and its messages (com.sap.bi.et.common.BExSB): keeps the last message.
 Imports System
 Imports System.Xml
 Imports System.Collections

@@ -1,4 +1,4 @@
-' Stand-in for com.sap.bi.et.common.BExTextsServices (outside code that is not part of this project).
+' Stand-in for the global text pool and its maintenance dialog (com.sap.bi.et.common.BExTextsServices), on stubs/data/texts/textpool.xml.
 Imports System
 Imports System.Xml
 Imports System.Collections

@@ -1,4 +1,4 @@
-' Stand-in for com.sap.bi.et.common.BExTypeConversions (outside code that is not part of this project).
+' Stand-in for the designer's type conversions (com.sap.bi.et.common.BExTypeConversions): colour parsing.
 Imports System
 Imports System.Xml
 Imports System.Collections

@@ -1,4 +1,4 @@
-' Stand-in for com.sap.bi.et.common.BExXMLServices (outside code that is not part of this project).
+' Working replacement for the designer's XML helpers (com.sap.bi.et.common.BExXMLServices): documents, transforms, alignment.
 Imports System
 Imports System.IO
 Imports System.Xml

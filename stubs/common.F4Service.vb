@@ -1,4 +1,4 @@
-' Stand-in for com.sap.bi.et.common.F4Service (outside code that is not part of this project).
+' Plain stand-in for the designer's F4 service registry (com.sap.bi.et.common.F4Service).
 Imports System
 Imports System.Xml
 Imports System.Collections

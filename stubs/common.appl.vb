@@ -1,4 +1,4 @@
-' Stand-in for com.sap.bi.et.common.appl (outside code that is not part of this project).
+' Plain stand-in for the designer's log and exception handlers (com.sap.bi.et.common.appl): writes to System.Diagnostics.Trace.
 Imports System
 Imports System.Xml
 Imports System.Collections

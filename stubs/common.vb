@@ -1,4 +1,4 @@
-' Stand-in for com.sap.bi.et.common (outside code that is not part of this project).
+' Stand-in for the designer's shared services (com.sap.bi.et.common): command line, files and URNs, registry, images, report texts, languages, escaping, trace.
 Imports System
 Imports System.Xml
 Imports System.Collections

@@ -1,4 +1,4 @@
-' Stand-in for mapcontrolhost (outside code that is not part of this project).
+' Plain stand-in for the hosted map editor (mapcontrolhost): a small form that edits the item's map customizing.
 Imports System
 Imports System.Xml
 Imports System.Collections

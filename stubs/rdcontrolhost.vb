@@ -1,4 +1,4 @@
-' Stand-in for rdcontrolhost (outside code that is not part of this project).
+' Plain stand-in for the hosted report editor (rdcontrolhost): a small form that edits the item's report customizing.
 Imports System
 Imports System.Xml
 Imports System.Collections

@@ -1,4 +1,4 @@
-' Stand-in for com.sap.bi.et.selector.BExSelectorDialog (outside code that is not part of this project).
+' Plain stand-in for the selector dialog (com.sap.bi.et.selector.BExSelectorDialog): lists a characteristic's values from the backend replacement.
 ' Plain selector dialog: lists the characteristic's values from the backend replacement, preselects the
 ' context's selections and returns the chosen value(s); a value may also be typed.
 Imports System

@@ -1,4 +1,4 @@
-' Stand-in for com.sap.bi.et.selector.api (outside code that is not part of this project).
+' Stand-in for the selector's context API (com.sap.bi.et.selector.api): plain data classes.
 ' Plain data classes: a selector context (the characteristic to select on, its provider, settings)
 ' and the selected values.
 Imports System

@@ -1,4 +1,4 @@
-' Stand-in for com.sap.bi.et.wad.RTFIntellisense (outside code that is not part of this project).
+' Plain stand-in for the rich-text editor's extended value-help event (com.sap.bi.et.wad.RTFIntellisense).
 Imports System
 Imports System.Xml
 Imports System.Collections

@@ -1,4 +1,4 @@
-' Stand-in for com.sap.bi.et.wad.WADBackend (outside code that is not part of this project).
+' Stand-in for the designer's backend services (com.sap.bi.et.wad.WADBackend): templates and reusable items of the backend replacement, plain open and save dialogs, help.
 ' Works on the backend replacement (stubs/data/backend): its catalog, stored templates and reusable items;
 ' the open and save dialogs are a plain list of the catalog's objects.
 Imports System

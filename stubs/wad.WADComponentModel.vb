@@ -1,4 +1,4 @@
-' Stand-in for com.sap.bi.et.wad.WADComponentModel (outside code that is not part of this project).
+' Stand-in for the designer's tag list file (com.sap.bi.et.wad.WADComponentModel).
 Imports System
 Imports System.Xml
 Imports System.Collections

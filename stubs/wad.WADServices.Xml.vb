@@ -1,4 +1,4 @@
-' Stand-in for com.sap.bi.et.wad.WADServices (outside code that is not part of this project): XML services of the page.
+' Working replacement for the designer's page services (com.sap.bi.et.wad.WADServices): commands, page navigation, messages.
 Imports System
 Imports System.Xml
 Imports System.Collections

@@ -1,4 +1,4 @@
-' Stand-in for com.sap.bi.et.wad.WADServices (outside code that is not part of this project).
+' Working replacement for the designer's parameter model (com.sap.bi.et.wad.WADServices): parameter sets and instances, value helps, selector triggers, on stubs/data/metadata.xml and valuehelp.xml.
 Imports System
 Imports System.Xml
 Imports System.Collections

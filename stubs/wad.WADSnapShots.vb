@@ -1,4 +1,4 @@
-' Stand-in for com.sap.bi.et.wad.WADSnapShots (outside code that is not part of this project).
+' Stand-in for the designer's undo snapshots (com.sap.bi.et.wad.WADSnapShots).
 ' Undo steps: a snapshot keeps the template's document text, its kind and description.
 Imports System
 Imports System.Xml

@@ -1,4 +1,4 @@
-' Stand-in for com.sap.bi.et.wad.WADStyleSheetServices (outside code that is not part of this project).
+' Plain stand-in for the designer's image select box (com.sap.bi.et.wad.WADStyleSheetServices).
 Imports System
 Imports System.Xml
 Imports System.Collections

@@ -1,4 +1,4 @@
-' Stand-in for com.sap.bi.et.wad.controllib (outside code that is not part of this project).
+' Working replacement for the designer's large-value handling (com.sap.bi.et.wad.controllib).
 Imports System
 Imports System.Xml
 Imports System.Collections

@@ -1,4 +1,4 @@
-' Stand-in for com.sap.bi.et.wad.hosted (outside code that is not part of this project).
+' Stand-in for the hosted editors' interfaces (com.sap.bi.et.wad.hosted).
 Imports System
 Imports System.Xml
 Imports System.Collections

@@ -1,4 +1,4 @@
-' Stand-in for com.sap.bi.et.wad.info (outside code that is not part of this project).
+' Stand-in for the backend's release information (com.sap.bi.et.wad.info), read from the backend replacement's catalog.
 ' The backend's release level comes from the backend replacement's catalog (stubs/data/backend).
 Imports System
 Imports System.Xml

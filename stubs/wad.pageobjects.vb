@@ -1,4 +1,4 @@
-' Stand-in for com.sap.bi.et.wad.pageobjects (outside code that is not part of this project).
+' Working replacement for the designer's web templates and reusable items (com.sap.bi.et.wad.pageobjects).
 ' Web templates (pages) and reusable web items held in memory; reusable items come from the backend replacement.
 Imports System
 Imports System.Xml

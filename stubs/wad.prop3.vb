@@ -1,4 +1,4 @@
-' Stand-in for com.sap.bi.et.wad.prop3 (outside code that is not part of this project).
+' Plain stand-in for the designer's parameter table (com.sap.bi.et.wad.prop3): lists the root instance's parameters and lets the user edit their values.
 Imports System
 Imports System.Xml
 Imports System.Collections

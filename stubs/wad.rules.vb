@@ -1,4 +1,4 @@
-' Stand-in for com.sap.bi.et.wad.rules (outside code that is not part of this project).
+' Working replacement for the designer's XSLT rules (com.sap.bi.et.wad.rules): Generic2Compact and Command2Javascript in stubs/data/rules.
 Imports System
 Imports System.Xml
 Imports System.Collections

@@ -1,4 +1,4 @@
-' Stand-in for com.sap.bi.et.wad.ui.Controls (outside code that is not part of this project).
+' Plain stand-in for the designer's controls (com.sap.bi.et.wad.ui.Controls): bound combo, registry text box, combo, configurable pattern pane.
 Imports System
 Imports System.Xml
 Imports System.Collections

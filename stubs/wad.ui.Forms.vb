@@ -1,4 +1,4 @@
-' Stand-in for com.sap.bi.et.wad.ui.Forms (outside code that is not part of this project).
+' Plain stand-in for the designer's Windows Forms wrappers (com.sap.bi.et.wad.ui.Forms): the Windows Forms controls.
 Imports System
 Imports System.Xml
 Imports System.Collections

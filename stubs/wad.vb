@@ -1,4 +1,4 @@
-' Stand-in for com.sap.bi.et.wad (outside code that is not part of this project).
+' Stand-in for the designer's message boxes and help (com.sap.bi.et.wad).
 Imports System
 Imports System.Xml
 Imports System.Collections

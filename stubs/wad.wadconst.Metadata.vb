@@ -1,4 +1,4 @@
-' Stand-in for com.sap.bi.et.wad.wadconst (outside code that is not part of this project): metadata, configuration resources and folders.
+' Working replacement for the designer's metadata, configuration resources and folders (com.sap.bi.et.wad.wadconst), on stubs/data.
 Imports System
 Imports System.IO
 Imports System.Xml

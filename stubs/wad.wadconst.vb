@@ -1,4 +1,4 @@
-' Stand-in for com.sap.bi.et.wad.wadconst (outside code that is not part of this project).
+' Stand-in for the designer's constants and services (com.sap.bi.et.wad.wadconst): texts, dialog starter, namespaces, fonts, shortcuts, settings, text tables.
 Imports System
 Imports System.Xml
 Imports System.Collections
