@@ -11,6 +11,7 @@ Public Class DialogScript
     Private ReadOnly mSteps As New Queue(Of KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form)))
     Private WithEvents mTimer As New System.Windows.Forms.Timer With {.Interval = 40}
     Private mStarted As DateTime = DateTime.Now
+    Private mLastTop As Form
 
     ''' <summary>Adds a step for the next form of type T.</summary>
     Public Function [On](Of T As Form)(ByVal iAction As Action(Of T)) As DialogScript
@@ -61,7 +62,11 @@ Public Class DialogScript
             lTop.Close()
             Return
         End If
+        ' A form acts only once it has stayed on top for two ticks, so a closing dialog's owner is
+        ' not acted on while it still takes in the dialog's result.
+        If lTop IsNot mLastTop Then mLastTop = lTop : Return
         If mSteps.Count = 0 OrElse Not mSteps.Peek().Key(lTop) Then Return
+        mLastTop = Nothing
         Dim lStep = mSteps.Dequeue()
         Dim lAction As Action(Of Form) = lStep.Value
         lTop.BeginInvoke(New Action(Sub() lAction(lTop)))
