@@ -9,12 +9,12 @@ Imports com.sap.bi.et.wad.wiz
 Partial Public Class MainForm
     Inherits Form
 
-    Private ReadOnly pnlJobs As New FlowLayoutPanel With {.Dock = DockStyle.Left, .Width = 260, .AutoScroll = True, .FlowDirection = FlowDirection.TopDown, .WrapContents = False}
+    Private ReadOnly pnlJobs As New FlowLayoutPanel With {.Dock = DockStyle.Left, .Width = 740, .AutoScroll = True, .FlowDirection = FlowDirection.TopDown, .WrapContents = True}
     Private ReadOnly txtResult As New TextBox With {.Dock = DockStyle.Fill, .Multiline = True, .ScrollBars = ScrollBars.Both, .WordWrap = False, .ReadOnly = True, .Name = "txtResult"}
 
     Public Sub New()
         Text = "Web template designer – example"
-        Size = New Size(1000, 700)
+        Size = New Size(1260, 880)
         Controls.Add(txtResult)
         Controls.Add(pnlJobs)
         AddHandler pnlJobs.Scroll, Sub() pnlJobs.Invalidate(True) ' Mono leaves buttons scrolled into view undrawn
