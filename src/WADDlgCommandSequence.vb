@@ -237,6 +237,7 @@ Partial Public Class WADdlgCommandSequence
             'no need to show the message dialog if no command has been defined yet
 
             DialogCommandResult = EnumCommandEditResult.Deleted
+            Me.DialogResult = System.Windows.Forms.DialogResult.Abort
             Me.Hide()
             Return
         End If
@@ -248,6 +249,7 @@ Partial Public Class WADdlgCommandSequence
                 ' stay.
                 DeleteAllCommandChildren(mParentNode)
                 DialogCommandResult = EnumCommandEditResult.Deleted
+                Me.DialogResult = System.Windows.Forms.DialogResult.Abort
                 Me.Hide()
             Case MsgBoxResult.Cancel
                 Return

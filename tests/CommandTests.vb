@@ -196,6 +196,26 @@ Public Class CommandTests
     End Sub
 
     <Fact>
+    Public Sub Sequence_DeleteAllLeavesTheOwnerEnabled()
+        Dim lParent = Commands("BACK_TO_START", "SET_ITEM_VISIBILITY")
+        Dim lOwnerEnabled As Boolean = False
+        Dim lResult = New DialogScript().
+            On(Of WADdlgCommandSequence)(Sub(f) DialogScript.Click(f, "btnDeleteAll")).
+            OnTitle("Web Application Designer", Sub(f) DialogScript.Click(f, "OK")).
+            Run(Function()
+                    Using lOwner As New Form()
+                        lOwner.Show()
+                        Dim lRC = WADdlgCommandSequence.Run(lParent, lOwner, Nothing)
+                        lOwnerEnabled = lOwner.Enabled
+                        Return lRC
+                    End Using
+                End Function)
+        Assert.Equal(Result.Deleted, lResult)
+        Assert.Equal("", Types(lParent))
+        Assert.True(lOwnerEnabled)
+    End Sub
+
+    <Fact>
     Public Sub Cancel_LeavesTheXMLUnchanged()
         Dim lParent = Commands("BACK_TO_START", "SET_ITEM_VISIBILITY")
         Dim lBefore As String = lParent.OuterXml
