@@ -57,7 +57,7 @@ Namespace com.sap.bi.et.wad.ui.Forms
         Inherits Global.System.Windows.Forms.DataGrid
         ' Mono's grid keeps its current-cell guard set when a bound empty list gets its first row
         ' (its position handler fails before the rows exist), after which no row can be chosen;
-        ' the guard is cleared when the user comes to the grid.
+        ' the guard is cleared when the user comes to the grid and when a row is set.
         Private Shared ReadOnly sCellGuard As Global.System.Reflection.FieldInfo = GetType(Global.System.Windows.Forms.DataGrid).GetField("setting_current_cell", Global.System.Reflection.BindingFlags.NonPublic Or Global.System.Reflection.BindingFlags.Instance)
         Protected Overrides Sub OnEnter(e As EventArgs)
             If sCellGuard IsNot Nothing Then sCellGuard.SetValue(Me, False)
@@ -67,6 +67,15 @@ Namespace com.sap.bi.et.wad.ui.Forms
             If sCellGuard IsNot Nothing Then sCellGuard.SetValue(Me, False)
             MyBase.OnMouseDown(e)
         End Sub
+        Public Shadows Property CurrentRowIndex As Integer
+            Get
+                Return MyBase.CurrentRowIndex
+            End Get
+            Set(value As Integer)
+                If sCellGuard IsNot Nothing Then sCellGuard.SetValue(Me, False)
+                MyBase.CurrentRowIndex = value
+            End Set
+        End Property
     End Class
     Public Class DataGridTableStyle
         Inherits Global.System.Windows.Forms.DataGridTableStyle

@@ -110,6 +110,14 @@ Public Class ItemTests
     End Sub
 
     <Fact>
+    Public Sub J11_OpensOnTheStoredValueAndOKKeepsIt()
+        MainForm.LoadSample()
+        MainForm.Find(String.Format(cDropdownParam, "CHARACTERISTIC")).SetAttribute("value", "0CALYEAR")
+        Dim lNode = Pick(String.Format(cDropdownParam, "CHARACTERISTIC"), Sub(f) DialogScript.Click(DialogScript.Ctl(Of Control)(f, "ctlValueHelp"), "btnOK"))
+        Assert.Equal("0CALYEAR", lNode.GetAttribute("value"))
+    End Sub
+
+    <Fact>
     Public Sub J11_ManualInputIsWritten()
         MainForm.LoadSample()
         Dim lCustom As Boolean
