@@ -982,10 +982,9 @@ Namespace com.sap.bi.et.wad.WADServices
 
     Public Class WADsParameterOverride
         ''' <summary>
-        ''' Lays iOverlay's parameters over iTarget's: a parameter of the overlay replaces the
-        ''' target's attributes (value, text…) and content, recursively by name (and position among
-        ''' equally named entries); parameters the target lacks are copied in; the target's other
-        ''' parameters stay.
+        ''' Fills iTarget's gaps from iOverlay: iTarget's own parameters, attributes (value, text…),
+        ''' content and a CHOICE's chosen branch stay; parameters and attributes iTarget lacks are
+        ''' copied in, recursively by name (and position among equally named entries).
         ''' </summary>
         Public Shared Sub OverlayParameterSet(iTarget As XmlElement, iOverlay As XmlElement)
             If iTarget Is Nothing OrElse iOverlay Is Nothing Then Exit Sub
@@ -994,6 +993,8 @@ Namespace com.sap.bi.et.wad.WADServices
                 If Not ParamXml.IsBIElement(lNode, "param") Then Continue For
                 Dim lOver As XmlElement = CType(lNode, XmlElement)
                 Dim lName As String = lOver.GetAttribute("name")
+                ' a CHOICE holds its chosen branch only
+                If iTarget.GetAttribute("type") = "CHOICE" AndAlso iTarget.HasAttribute("value") AndAlso lName <> iTarget.GetAttribute("value") Then Continue For
                 Dim lPos As Integer = 1
                 If lSeen.ContainsKey(lName) Then lPos = lSeen(lName) + 1
                 lSeen(lName) = lPos
@@ -1003,24 +1004,16 @@ Namespace com.sap.bi.et.wad.WADServices
                     Continue For
                 End If
                 For Each lAttr As XmlAttribute In lOver.Attributes
-                    If lAttr.NamespaceURI = "" Then lTarget.SetAttribute(lAttr.LocalName, lAttr.Value)
+                    If lAttr.NamespaceURI = "" AndAlso Not lTarget.HasAttribute(lAttr.LocalName) Then lTarget.SetAttribute(lAttr.LocalName, lAttr.Value)
                 Next
-                ' content other than parameters (bi:text, commands, XML) comes from the overlay when it has any
-                Dim lContent As New List(Of XmlNode)
-                For Each lChild As XmlNode In lOver.ChildNodes
-                    If lChild.NodeType = XmlNodeType.Element AndAlso Not ParamXml.IsBIElement(lChild, "param") Then lContent.Add(lChild)
+                ' content other than parameters (bi:text, commands, XML) comes from the overlay when the target has none
+                Dim lHasContent As Boolean = False
+                For Each lChild As XmlNode In lTarget.ChildNodes
+                    If lChild.NodeType = XmlNodeType.Element AndAlso Not ParamXml.IsBIElement(lChild, "param") Then lHasContent = True
                 Next
-                If lContent.Count > 0 Then
-                    For Each lChild As XmlNode In ParamXml.ChildList(lTarget)
-                        If lChild.NodeType = XmlNodeType.Element AndAlso Not ParamXml.IsBIElement(lChild, "param") Then lTarget.RemoveChild(lChild)
-                    Next
-                    For Each lChild As XmlNode In lContent
-                        lTarget.AppendChild(iTarget.OwnerDocument.ImportNode(lChild, True))
-                    Next
-                End If
-                If lTarget.GetAttribute("type") = "CHOICE" AndAlso lTarget.HasAttribute("value") Then
-                    For Each lChild As XmlNode In ParamXml.ChildList(lTarget)
-                        If ParamXml.IsBIElement(lChild, "param") AndAlso CType(lChild, XmlElement).GetAttribute("name") <> lTarget.GetAttribute("value") Then lTarget.RemoveChild(lChild)
+                If Not lHasContent Then
+                    For Each lChild As XmlNode In lOver.ChildNodes
+                        If lChild.NodeType = XmlNodeType.Element AndAlso Not ParamXml.IsBIElement(lChild, "param") Then lTarget.AppendChild(iTarget.OwnerDocument.ImportNode(lChild, True))
                     Next
                 End If
                 OverlayParameterSet(lTarget, lOver)

@@ -165,19 +165,17 @@ Namespace com.sap.bi.et.wad.pageobjects
         Public Shared Function getMergedPreviousNode(iNode As XmlElement) As XmlElement
             Dim lDoc As New Global.com.sap.bi.et.common.BExXMLServices.BExXMLDoc
             Dim lDefaults As XmlElement = Global.com.sap.bi.et.wad.WADServices.WADsMDItemMetaDataParameter.GetMDItemDefaultTree(iNode.GetAttribute("type"))
-            If lDefaults IsNot Nothing Then lDoc.AppendChild(lDoc.ImportNode(lDefaults, True))
             Dim lLibName As String = ReferencedLibItemName(iNode)
             If lLibName <> "" Then
                 Dim lLib As WebLibItem = GetReusableWebItem(lLibName)
                 If lLib IsNot Nothing AndAlso lLib.ItemElement IsNot Nothing Then
-                    Dim lLibCopy As XmlElement = CType(lDoc.ImportNode(lLib.ItemElement, True), XmlElement)
-                    If lDoc.DocumentElement Is Nothing Then
-                        lDoc.AppendChild(lLibCopy)
-                    Else
-                        Global.com.sap.bi.et.wad.WADServices.WADsParameterOverride.OverlayParameterSet(lDoc.DocumentElement, lLibCopy)
-                    End If
+                    ' the reusable item's own values stay, the defaults fill its gaps
+                    lDoc.AppendChild(lDoc.ImportNode(lLib.ItemElement, True))
+                    Global.com.sap.bi.et.wad.WADServices.WADsParameterOverride.OverlayParameterSet(lDoc.DocumentElement, lDefaults)
+                    Return lDoc.DocumentElement
                 End If
             End If
+            If lDefaults IsNot Nothing Then lDoc.AppendChild(lDoc.ImportNode(lDefaults, True))
             Return lDoc.DocumentElement
         End Function
 

@@ -186,6 +186,29 @@ Public Class ItemTests
     End Sub
 
     <Fact>
+    Public Sub J21_CommandPreviousKeepsTheTargetsOwnValues()
+        MainForm.LoadSample()
+        Dim lChart As XmlElement = MainForm.Find("//bi:item[@name='CHART_ITEM_1']")
+        Dim lWidth As XmlElement = CType(lChart.AppendChild(lChart.OwnerDocument.CreateElement("bi", "param", lChart.NamespaceURI)), XmlElement)
+        lWidth.SetAttribute("name", "WIDTH")
+        lWidth.SetAttribute("value", "640")
+        Dim lItemPrevious As XmlElement = WADPreviousNodeServices.getBIPreviousElement(MainForm.Find("//bi:cmd_item_parameters"))
+        Assert.Equal("640", WADsBIXDoc.Simple.getParameterNode(lItemPrevious, "WIDTH").GetAttribute("value"))
+        Assert.Equal("300", WADsBIXDoc.Simple.getParameterNode(lItemPrevious, "HEIGHT").GetAttribute("value"))
+
+        Dim lDP2 As XmlElement = MainForm.Find("//bi:data_provider[@name='DP_2']")
+        lDP2.RemoveChild(WADsBIXDoc.Simple.getParameterNode(lDP2, "FILTER"))
+        Dim lParams As XmlElement = MainForm.Find("//bi:cmd_data_provider_parameters")
+        WADsBIXDoc.Simple.getParameterNode(CType(lParams.ParentNode, XmlElement), "TARGET_DATA_PROVIDER_REF").SetAttribute("value", "DP_2")
+        Dim lDPPrevious As XmlElement = WADPreviousNodeServices.getBIPreviousElement(lParams)
+        Dim lState As XmlElement = WADsBIXDoc.Simple.getParameterNode(lDPPrevious, "INITIAL_STATE")
+        Assert.Equal("QUERY_VIEW", lState.GetAttribute("value"))
+        Assert.Equal("0SALES_V001", WADsBIXDoc.Simple.getParameterNode(lState, "QUERY_VIEW").GetAttribute("value"))
+        Assert.Null(WADsBIXDoc.Simple.getParameterNode(lState, "QUERY"))
+        Assert.NotNull(WADsBIXDoc.Simple.getParameterNode(lDPPrevious, "FILTER"))
+    End Sub
+
+    <Fact>
     Public Sub J21_CommandParametersWithoutResolvableTargetAndWithoutContext()
         MainForm.LoadSample()
         ' a target of another type than the parameters' type: that type's defaults
