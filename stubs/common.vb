@@ -35,7 +35,7 @@ Namespace com.sap.bi.et.common
         End Class
     End Class
 
-    ''' <summary>Files and folders: names relative to the program, BW URNs (prefix → local folder), temp files.</summary>
+    ''' <summary>Files and folders: names relative to the program, repository URNs (prefix → local folder), temp files.</summary>
     Public Class BExFileServices
         Private Shared smURNs As Hashtable
 

@@ -7,7 +7,7 @@ Imports System.Windows.Forms
 Namespace com.sap.bi.et.wad
     ''' <summary>The designer's message boxes.</summary>
     Public Class Message
-        Private Const cCaption As String = "Web Application Designer"
+        Private Const cCaption As String = "Designer"
 
         Public Shared Function MsgBox(iText As String, iStyle As MsgBoxStyle, iArg3 As Object) As MsgBoxResult
             Dim lButtons As MessageBoxButtons = CType(iStyle And 7, MessageBoxButtons)

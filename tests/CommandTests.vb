@@ -183,12 +183,12 @@ Public Class CommandTests
         Dim lRowsAfterNo As Integer = -1
         Dim lResult = New DialogScript().
             On(Of WADdlgCommandSequence)(Sub(f) DialogScript.Click(f, "btnDeleteAll")).
-            OnTitle("Web Application Designer", Sub(f) DialogScript.Click(f, "Cancel")).
+            OnTitle("Designer", Sub(f) DialogScript.Click(f, "Cancel")).
             On(Of WADdlgCommandSequence)(Sub(f)
                                              lRowsAfterNo = DialogScript.Ctl(Of ListView)(f, "lsvCommands").Items.Count
                                              DialogScript.Click(f, "btnDeleteAll")
                                          End Sub).
-            OnTitle("Web Application Designer", Sub(f) DialogScript.Click(f, "OK")).
+            OnTitle("Designer", Sub(f) DialogScript.Click(f, "OK")).
             Run(Function() WADdlgCommandSequence.Run(lParent, Nothing, Nothing))
         Assert.Equal(2, lRowsAfterNo)
         Assert.Equal(Result.Deleted, lResult)
@@ -201,7 +201,7 @@ Public Class CommandTests
         Dim lOwnerEnabled As Boolean = False
         Dim lResult = New DialogScript().
             On(Of WADdlgCommandSequence)(Sub(f) DialogScript.Click(f, "btnDeleteAll")).
-            OnTitle("Web Application Designer", Sub(f) DialogScript.Click(f, "OK")).
+            OnTitle("Designer", Sub(f) DialogScript.Click(f, "OK")).
             Run(Function()
                     Using lOwner As New Form()
                         lOwner.Show()

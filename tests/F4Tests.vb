@@ -56,7 +56,7 @@ Public Class F4Tests
                 Assert.Equal("<a x=""1"" />", f.TheText)
                 f.TheText = "<a x=""2"">"
                 DialogScript.Click(f, "btnOK")
-            End Sub).OnTitle("Web Application Designer", Sub(f)
+            End Sub).OnTitle("Designer", Sub(f)
                                                              lRefused = True
                                                              f.Close()
                                                          End Sub).On(Of WADdlgEditXML)(

@@ -61,7 +61,7 @@ Public Class ItemTests
                                                                    lShown = DialogScript.Ctl(Of TextBox)(f, "txtItemDescription").Text
                                                                    DialogScript.Ctl(Of TextBox)(f, "txtItemDescription").Text = ""
                                                                    DialogScript.Click(f, "btnOK")
-                                                               End Sub).OnTitle("Web Application Designer", Sub(f)
+                                                               End Sub).OnTitle("Designer", Sub(f)
                                                                                                                 lRefused = True
                                                                                                                 DialogScript.Click(f, "OK")
                                                                                                             End Sub).On(Of WADdlgMaintainMItem)(Sub(f)
