@@ -160,7 +160,7 @@ Partial Public Class WADdlgCommandSequence
             lsvCommands_SelectedIndexChanged(Nothing, Nothing)
 
         Catch ex As Exception
-            Message.MsgBox("end", MsgBoxStyle.OkOnly, Nothing)
+            Message.MsgBox(ex.Message, MsgBoxStyle.OkOnly, Nothing)
         End Try
 
     End Sub
@@ -844,6 +844,7 @@ Partial Public Class WADdlgCommandSequence
         System.Windows.Forms.Application.DoEvents()
         Dim lDlgResult As System.Windows.Forms.DialogResult
         lDlgResult = WADDialogStarter.ShowDialog(CType(lDlg, System.Windows.Forms.Form), iParentForm, Nothing, Nothing)
+        lDlg.Dispose()
 
         ' The outcome is read from DialogCommandResult, not from the form's DialogResult. This
         ' dialog only sets Cancel, Finished and Deleted, and anything else is returned as
@@ -921,9 +922,11 @@ Partial Public Class WADdlgCommandSequence
                 ' The metadata lookup uses the upper-case type, while the cache key keeps the
                 ' original case.
                 lEntry = WADcMetadata.getMItem(lCommandType.ToUpper)
-                lCaption = lEntry.Caption
-                lDescription = lEntry.Caption
-                ' An empty metadata text falls back to the type name.
+                If lEntry IsNot Nothing Then
+                    lCaption = lEntry.Caption
+                    lDescription = lEntry.Description
+                End If
+                ' An empty or unknown metadata text falls back to the type name.
                 If lCaption = String.Empty Then lCaption = lCommandType
                 If lDescription = String.Empty Then lDescription = lCommandType
                 sHshCaptionTexts.Add(lCommandType, lCaption)

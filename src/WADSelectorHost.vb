@@ -535,7 +535,7 @@ Public Class WADSelectorHost
 
     Private Shared Sub AddSelectorMappingToCacheReplacing(ByRef iType As String, ByRef iTrigger As XmlElement, ByRef iSelectorMapping As SelectorMapping)
         tracer.Assert(Not iSelectorMapping Is Nothing, "No information provided")
-        tracer.Assert(Not (iType Is Nothing AndAlso iType.Equals(String.Empty)), "No information provided")
+        tracer.Assert(Not (iType Is Nothing OrElse iType.Equals(String.Empty)), "No information provided")
         tracer.Assert(Not iTrigger Is Nothing, "No information provided")
         Dim cacheHashtabTypeSpec As Hashtable
         If lTypeCacheHashtable.ContainsKey(iType) Then

@@ -554,6 +554,7 @@ Public Class WADWizTemplateShared
             Dim ltemptextfilename As String = BExFileServices.GetTempFileNameFN() & ".txt"
             BExFileServices.StringToFileFN(ltemptextfilename, TmpTemplate.OuterXml)
             BExFileServices.ExecuteBatchFN("notepad", ltemptextfilename, True, 5000)
+            Return True
         Catch ex As Exception
             Log.Debug.Exception("$ Error accessing file/Transforming file: " & l, ex)
             Log.Trace.Exception(ex, Nothing)
@@ -653,7 +654,7 @@ Public Class WADWizTemplateShared
         ' no match remains, so StripNode must remove the node it is given.
         While Not lpattern Is Nothing
             If lpattern Is lpattern.OwnerDocument.DocumentElement Then
-                iTemplate.XML.LoadXml("")
+                iTemplate.XML.LoadXml("<bi:bisp xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp"" />")
                 Exit While
             Else
                 BExXMLShared.StripNode(lpattern)

@@ -366,7 +366,7 @@ Partial Friend Class WADctlCMDItemParameterTarget
                     If lItemNode IsNot Nothing Then
                         Dim lItemTYpe As String = lItemNode.GetAttribute("type")
                         If lMDType <> lItemTYpe Then
-                            common.BExSB.BExSBMgr.SetStatusBarWAD(common.BExSB.BExSBMsg.EnumBEXSBState.Warning, WADR3Text.WADText("C11", "Web item type of web item &1 (&2) does not match command parameter type &3", lRefName, lMDType, lItemTYpe), common.BExSB.BExSBMsg.EnumBEXSBFocusBehaviour.None)
+                            common.BExSB.BExSBMgr.SetStatusBarWAD(common.BExSB.BExSBMsg.EnumBEXSBState.Warning, WADR3Text.WADText("C11", "Web item type of web item &1 (&2) does not match command parameter type &3", lRefName, lItemTYpe, lMDType), common.BExSB.BExSBMsg.EnumBEXSBFocusBehaviour.None)
                         End If
                     Else
                         common.BExSB.BExSBMgr.SetStatusBarWAD(common.BExSB.BExSBMsg.EnumBEXSBState.Warning, WADR3Text.WADText("C12", "Web item type of Web item &1 can not be determined (adjust type &2)", lRefName, lMDType), common.BExSB.BExSBMsg.EnumBEXSBFocusBehaviour.None)
@@ -383,7 +383,7 @@ Partial Friend Class WADctlCMDItemParameterTarget
                     If lDPNode IsNot Nothing Then
                         Dim lDPType As String = lDPNode.GetAttribute("type")
                         If lMDType <> lDPType Then
-                            common.BExSB.BExSBMgr.SetStatusBarWAD(common.BExSB.BExSBMsg.EnumBEXSBState.Warning, WADR3Text.WADText("650", "Web data provider type of web data provider &1 (&2) does not match command parameter type &3", lDPRefName, lMDType, lDPType), common.BExSB.BExSBMsg.EnumBEXSBFocusBehaviour.None)
+                            common.BExSB.BExSBMgr.SetStatusBarWAD(common.BExSB.BExSBMsg.EnumBEXSBState.Warning, WADR3Text.WADText("650", "Web data provider type of web data provider &1 (&2) does not match command parameter type &3", lDPRefName, lDPType, lMDType), common.BExSB.BExSBMsg.EnumBEXSBFocusBehaviour.None)
                         End If
                     Else
                         common.BExSB.BExSBMgr.SetStatusBarWAD(common.BExSB.BExSBMsg.EnumBEXSBState.Warning, WADR3Text.WADText("651", "Web data provider type of Web data provider &1 can not be determined (adjust type &2)", lDPRefName, lMDType), common.BExSB.BExSBMsg.EnumBEXSBFocusBehaviour.None)

@@ -115,9 +115,9 @@ Partial Public Class WADctlEditViewTemplateWizard
                 If TypeOf (lNode) Is XmlElement Then
                     Dim lElement As XmlElement = lNode
                     Dim lAttrib As String = lElement.GetAttribute("http-equiv")
-                    If Not lAttrib Is Nothing AndAlso Not lAttrib.Equals(String.Empty) Then
-                        ' The first meta with any non-empty http-equiv is reused and overwritten
-                        ' below, e.g. a refresh meta would be turned into the Content-Type meta.
+                    If String.Equals(lAttrib, "Content-Type", StringComparison.OrdinalIgnoreCase) Then
+                        ' Only the Content-Type meta is reused and overwritten below; others,
+                        ' such as a refresh meta, stay as they are.
                         lRootElement = lElement
                         lFound = True
                         Exit For
@@ -244,18 +244,19 @@ Partial Public Class WADctlEditViewTemplateWizard
         End If
         SetBWTWizRootDir(oMyTemplate.CWTypeName)
         ' Steps are looked up by their @number attribute, not by position, so the configuration
-        ' must number them 1..N without gaps for the step count and the lookup to agree.
+        ' must number them 1..N without gaps for the step count and the lookup to agree. Past the
+        ' last step or at a gap llistNode is Nothing, which the checks below handle.
         Dim llistNode As XmlNode = WADWizTemplateShared.DialogPathNode(oMyTemplate.CWTypeName).SelectSingleNode("./tw:step[@number=" + mCurrentStep.ToString() + "]", BINamespaceManager.xmlnsmgr)
         Dim lSteps As XmlNodeList = WADWizTemplateShared.DialogPathNode(oMyTemplate.CWTypeName).SelectNodes("./tw:step", BINamespaceManager.xmlnsmgr)
         Dim lname As String = ""
-        Dim lname1 As XmlNode = llistNode.SelectSingleNode("./tw:stepname", BINamespaceManager.xmlnsmgr)
+        Dim lname1 As XmlNode = llistNode?.SelectSingleNode("./tw:stepname", BINamespaceManager.xmlnsmgr)
         If Not lname1 Is Nothing Then
             lname = BExTextPool.BWTextReport(BExXMLShared.ParseAttrStringVal(lname1, "TEXTPROGRAM", ""), BExXMLShared.ParseAttrStringVal(lname1, "TEXTKEY", ""), BExXMLShared.ParseAttrStringVal(lname1, "CaPTION", ""))
         Else
             Log.Trace.Fail("Step " + mCurrentStep.ToString() + " does not have name. Use child XML: step/stepname[@program='' @key='']", "")
         End If
         Dim lDesc As String = ""
-        Dim ldesc1 As XmlNode = llistNode.SelectSingleNode("./tw:stepdesc", BINamespaceManager.xmlnsmgr)
+        Dim ldesc1 As XmlNode = llistNode?.SelectSingleNode("./tw:stepdesc", BINamespaceManager.xmlnsmgr)
         If Not ldesc1 Is Nothing Then
             lDesc = BExTextPool.BWTextReport(BExXMLShared.ParseAttrStringVal(ldesc1, "TEXTPROGRAM", ""), BExXMLShared.ParseAttrStringVal(ldesc1, "TEXTKEY", ""), BExXMLShared.ParseAttrStringVal(ldesc1, "CaPTION", ""))
         Else
@@ -263,7 +264,7 @@ Partial Public Class WADctlEditViewTemplateWizard
         End If
 
         Dim lDesc2 As String = ""
-        Dim ldesc22 As XmlNode = llistNode.SelectSingleNode("./tw:stepdesc2", BINamespaceManager.xmlnsmgr)
+        Dim ldesc22 As XmlNode = llistNode?.SelectSingleNode("./tw:stepdesc2", BINamespaceManager.xmlnsmgr)
         If Not ldesc22 Is Nothing Then
             lDesc2 = BExTextPool.BWTextReport(BExXMLShared.ParseAttrStringVal(ldesc22, "TEXTPROGRAM", ""), BExXMLShared.ParseAttrStringVal(ldesc22, "TEXTKEY", ""), BExXMLShared.ParseAttrStringVal(ldesc22, "CaPTION", ""))
         End If

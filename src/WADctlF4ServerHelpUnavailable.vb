@@ -3,7 +3,7 @@ Partial Class WADctlF4ServerHelpUnavailable
     Private Sub btnDetails_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDetails.Click
         ' The designed height is 235, so the first click expands to 400; later clicks alternate
         ' between 250 and 400.
-        If Me.Height < 250 Then
+        If Me.Height <= 250 Then
             Me.Height = 400
         Else
             Me.Height = 250

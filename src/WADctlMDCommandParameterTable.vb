@@ -50,12 +50,12 @@ Friend Class WADctlMDCommandParameterTable
                             If mItemType <> String.Empty Then
                                 ' A parameter node is created only for types the metadata knows.
                                 If wadcMetadata.getAllMItem(mItemType) IsNot Nothing Then
-                                    WADcCommand.AlignMItemParameterNodeCreating(Me.oMDItemNode, mItemType)
+                                    WADcCommand.AlignMItemParameterNodeCreating(Me.mMItemNode, mItemType)
                                 End If
                             End If
                         End If
                     End If
-                    Value = WADcCommand.getMItemParameterNode(Value)
+                    Value = WADcCommand.getMItemParameterNode(Me.mMItemNode)
                 End If
                 Log.Debug.Assert(Not Value Is Nothing, "No information provided")
             ElseIf WADcCommand.IsSetDPParameterCommand(Value) Then
@@ -68,12 +68,12 @@ Friend Class WADctlMDCommandParameterTable
                             Dim dpType As String = dpNode.GetAttribute("type")
                             If dpType <> String.Empty Then
                                 If wadcMetadata.getAllMItem(dpType) IsNot Nothing Then
-                                    WADcCommand.AlignMItemParameterNodeCreating(Me.oMDItemNode, dpType)
+                                    WADcCommand.AlignMItemParameterNodeCreating(Me.mMItemNode, dpType)
                                 End If
                             End If
                         End If
                     End If
-                    Value = WADcCommand.getMItemParameterNode(Value)
+                    Value = WADcCommand.getMItemParameterNode(Me.mMItemNode)
                 End If
                 Log.Debug.Assert(Not Value Is Nothing, "No information provided")
             End If

@@ -140,6 +140,7 @@ Partial Public Class WADctlMessageDisplay
         If lsvMsg.SelectedIndices.Count > 0 Then
             Return lsvMsg.SelectedIndices.Item(0)
         End If
+        Return -1
     End Function
 
     Private Sub dtgStyles_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs)

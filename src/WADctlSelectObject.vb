@@ -190,7 +190,7 @@ Partial Friend Class WADctlSelectObject
         End If
         ' in RegistryGet den HasListsetting auslesen und im
         ' weiteren Schritt übernehmen oder nicht  
-        If "1" = com.sap.bi.et.common.BExRegistryServices.RegistryGet("WAD\" + RegKey, "HASLISTSETTINGS", "1") Then
+        If "1" = com.sap.bi.et.common.BExRegistryServices.RegistryGet("WAD\" + RegKey, "HASLISTSETTINGS", "0") Then
             ModeRegistry = True
         Else
             ModeRegistry = False
@@ -668,7 +668,7 @@ Partial Friend Class WADctlSelectObject
         ' A failed picture lookup is only logged; the caption and description stay shown.
         Try
             If LoadLeafImages Then
-                Me.pctObjectLogo.Image = imgLarge.Images(SafeSmallImageIndex(iPicture))
+                Me.pctObjectLogo.Image = imgLarge.Images(SafeLargeImageIndex(iPicture))
                 Me.pctObjectLogo.Visible = True
             Else
                 Me.pctObjectLogo.Visible = False
@@ -732,7 +732,7 @@ Partial Friend Class WADctlSelectObject
             selected = lsvLayouts.Items(lsvLayouts.SelectedIndices(0))
             SetNodeInformation(CType(selected, AListViewItem).Text, CType(selected, AListViewItem).Typename, _
                                CType(selected, AListViewItem).LongText, _
-                               CType(selected, AListViewItem).SmallImage)
+                               CType(selected, AListViewItem).LargeImage)
             Try
                 CreateSelectedItem(CType(selected, AListViewItem).Typename, CType(selected, AListViewItem).Text)
             Catch ex As Exception
@@ -893,7 +893,7 @@ Partial Friend Class WADctlSelectObject
                 SetNodeInformation(selectedNode.Text, _
                                    selectedNode.Typename, _
                                    selectedNode.LongText, _
-                                   selectedNode.SmallImage)
+                                   selectedNode.LargeImage)
             Else
                 SetNodeInformation("", _
                                    "", _

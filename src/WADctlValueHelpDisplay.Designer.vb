@@ -188,7 +188,7 @@ Partial Class WADctlValueHelpDisplay
         Me.Controls.Add(Me.txtPropertyName)
         Me.Controls.Add(Me.Panel2)
         Me.Name = "WADctlValueHelpDisplay"
-        Me.Size = New System.Drawing.Size(675, 305)
+        Me.Size = New System.Drawing.Size(675, 390)
         CType(Me.dtgValues, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.dtvValues, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.KeyValue1, System.ComponentModel.ISupportInitialize).EndInit()

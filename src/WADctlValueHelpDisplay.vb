@@ -52,6 +52,7 @@ Public Class WADctlValueHelpDisplay
                 filter = "KEY LIKE " & STH_IN_QTES & name & "*" & STH_IN_QTES
                 Try
                     dtvValues.RowFilter = filter
+                    mLastValidFilter = name
                 Catch exp As Data.SyntaxErrorException
                     Message.MsgBox(wadconst.WADR3Text.WADText("929", "This filter expression has incorrect syntax."), MsgBoxStyle.OkOnly, Nothing)
                 Catch expEval As Data.EvaluateException
@@ -66,7 +67,6 @@ Public Class WADctlValueHelpDisplay
                     filter = "KEY LIKE '" & mLastValidFilter & "*'"
                     txtPropName_TextChanged(Nothing, Nothing)
                 End Try
-                mLastValidFilter = name
             End If
             Me.Refresh()
         Catch exp As System.Exception
@@ -124,10 +124,12 @@ Public Class WADctlValueHelpDisplay
             Return mSelectedObjectIndex
         End Get
         Set(ByVal Value As Int32)
-            ' Only this setter disables OK. The Click, GotFocus, DoubleClick and
-            ' CurrentCellChanged handlers write the field directly and leave OK as it is.
+            ' Only this setter disables or enables OK. The Click, GotFocus and DoubleClick
+            ' handlers write the field directly and leave OK as it is.
             If Value < 0 Then
                 btnOK.Enabled = False
+            Else
+                btnOK.Enabled = True
             End If
             mSelectedObjectIndex = Value
         End Set
@@ -173,7 +175,7 @@ Public Class WADctlValueHelpDisplay
     Friend Event Close(ByVal iResult As Boolean)
 
     Private Sub dtgValues_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtgValues.CurrentCellChanged
-        mSelectedObjectIndex = dtgValues.CurrentRowIndex
+        SelectedObjectIndex = dtgValues.CurrentRowIndex
     End Sub
 
 End Class

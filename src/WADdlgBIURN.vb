@@ -40,7 +40,7 @@ Public Class WADdlgBIURN
         mParentNode = iParentNode
         Dim cl As XmlNodeList = mParentNode.SelectNodes(".//bi:command", BINamespaceManager.xmlnsmgr)
         Dim tmpbool As Boolean
-        If (Not (cl Is Nothing)) AndAlso (cl.Count <> 0) AndAlso (cl.Count <= 1) Then
+        If (Not (cl Is Nothing)) AndAlso (cl.Count > 1) Then
             tmpbool = False
         Else
             tmpbool = True

@@ -155,10 +155,9 @@ Public Class WADdlgFunctionName
             ' Captures(0) holds the whole match, keyword and "(" included, so both ends are
             ' stripped below.
             Dim lFuncName As String = lMatch.Captures(0).Value
-            If lFuncName.ToUpper.StartsWith("FUNCTION ") Then
-                ' 9 is the length of "FUNCTION ", so the strip happens only when the keyword is
-                ' followed by exactly one space.
-                lFuncName = lFuncName.Substring(9)
+            If lFuncName.ToUpper.StartsWith("FUNCTION") Then
+                ' 8 is the length of "FUNCTION"; the white space after the keyword goes too.
+                lFuncName = lFuncName.Substring(8).TrimStart()
             End If
             If lFuncName.ToUpper.EndsWith("(") Then
                 Dim lTrimMe() As Char = {"("}

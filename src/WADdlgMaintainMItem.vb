@@ -276,11 +276,13 @@ Partial Public Class WADdlgMaintainMItem
         Dim clTrans As New WADdlgMaintainMItem()
         clTrans.MDItemNode = cNode
         clTrans.mOrigMDItemNode = cNode
-        If clTrans.MDItemNode Is Nothing AndAlso iParentNode.ChildNodes.Count = 1 AndAlso iParentNode.FirstChild.LocalName = "command" Then
+        If clTrans.MDItemNode Is Nothing AndAlso iParentNode IsNot Nothing AndAlso iParentNode.ChildNodes.Count = 1 AndAlso iParentNode.FirstChild.LocalName = "command" Then
             clTrans.mOrigMDItemNode = CType(iParentNode.FirstChild, XmlElement)
             clTrans.MDItemNode = CType(iParentNode.FirstChild, XmlElement)
         End If
-        clTrans.mXDOc = CType(iParentNode.OwnerDocument, XmlDocument)
+        ' Without an element to edit there is nothing to show.
+        If clTrans.MDItemNode Is Nothing Then Return False
+        If iParentNode IsNot Nothing Then clTrans.mXDOc = CType(iParentNode.OwnerDocument, XmlDocument)
 
         Dim lResultCode As DialogResult = WADDialogStarter.ShowDialog(CType(clTrans, System.Windows.Forms.Form))
 

@@ -47,7 +47,7 @@ Public Class WADsF4GUIServices
         Return WADBackend.WADOSDialogues.OpenTemplate(aTN, aMessage, Common.BExControls.BExWindowController.MainForm)
     End Function
     Shared Function OpenFilter(ByRef aTN As String, ByRef aTText As String, ByRef aMessage As String) As Boolean
-        Return WADBackend.WADOSDialogues.OpenTemplate(aTN, aMessage, Common.BExControls.BExWindowController.MainForm)
+        Return WADBackend.WADOSDialogues.OpenSimpleObject(BExObjectType.Filter, aTN, aTText, Common.BExControls.BExWindowController.MainForm)
     End Function
     ''' <summary>
     ''' The value format is "TYPE:TECHNAME". For example, "QUERY:ZQ1" opens the dialog with Query
@@ -975,9 +975,8 @@ Public Class WADsF4GUIServices
                         ' Reattach and refresh happen only when the chart editor reports a
                         ' modification. Either way the array is returned.
                         lPI.ReAttachNode()
-                        ' "//" searches the whole owner document of lCN, not just the subtree
-                        ' under lCN.
-                        Dim lXCFNODE As Xml.XmlElement = CType(lCN.SelectSingleNode("//bi:param[@name='CHART_CUSTOMIZING']", BINamespaceManager.xmlnsmgr), XmlElement)
+                        ' ".//" searches only the subtree under lCN, so the marker lands on this chart.
+                        Dim lXCFNODE As Xml.XmlElement = CType(lCN.SelectSingleNode(".//bi:param[@name='CHART_CUSTOMIZING']", BINamespaceManager.xmlnsmgr), XmlElement)
                         ' A CHART_CUSTOMIZING parameter left without a value attribute is given
                         ' the marker "%NV%".
                         If lXCFNODE IsNot Nothing AndAlso Not lXCFNODE.HasAttribute("value") Then lXCFNODE.SetAttribute("value", "%NV%")

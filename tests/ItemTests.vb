@@ -89,6 +89,20 @@ Public Class ItemTests
     End Sub
 
     <Fact>
+    Public Sub J10_RunWithoutParentEditsTheItemAndWithoutItemShowsNothing()
+        MainForm.LoadSample()
+        Dim lBody As XmlElement = MainForm.Find("//h:body")
+        Dim lItem As XmlElement = MainForm.NewItem("TEXT_ITEM")
+        Dim lOK = New DialogScript().On(Of WADdlgMaintainMItem)(Sub(f)
+                                                                   SetParameter(f, "CSS_CLASS", "HEADING")
+                                                                   DialogScript.Click(f, "btnOK")
+                                                               End Sub).Run(Function() WADdlgMaintainMItem.Run(lBody.OwnerDocument, lItem, Nothing, Nothing))
+        Assert.True(lOK)
+        Assert.Equal("HEADING", CType(lItem.SelectSingleNode("bi:param[@name='CSS_CLASS']", com.sap.bi.et.wad.wadconst.BINamespaceManager.xmlnsmgr), XmlElement).GetAttribute("value"))
+        Assert.False(New DialogScript().Run(Function() WADdlgMaintainMItem.Run(lBody.OwnerDocument, Nothing, lBody, Nothing)))
+    End Sub
+
+    <Fact>
     Public Sub J11_FilterNarrowsTheListAndTheListedValueIsWritten()
         MainForm.LoadSample()
         Dim lRows As New List(Of Integer)
@@ -155,13 +169,20 @@ Public Class ItemTests
         Dim lPI As WADcParameterInstance = MainForm.ParamInstance(MainForm.Find(String.Format(cDropdownParam, "CHARACTERISTIC")))
         Dim lDialog As New WADdlgValueHelpSelect
         lDialog.PredefinedResultSet = WADF4HelpProvider.ConstructF4SetServerNew(lPI, lPI.MDParam, New WADKeyValueSet(lPI.ParamName))
+        ' a message of the backend beside the values: shown below OK and Cancel, not over them
+        WADF4HelpProvider.GetValueHelps(Nothing, Nothing, Nothing, Nothing, "CHARACTERISTIC", Nothing, lDialog.PredefinedResultSet)
         lDialog.UsePredefinedResultSet = True
+        Dim lCovered As Boolean = True
         Dim lResult = New DialogScript().On(Of WADdlgValueHelpSelect)(Sub(f)
+                                                                         Dim lHelp = DialogScript.Ctl(Of Control)(f, "ctlValueHelp")
+                                                                         Dim lMessages = DialogScript.Ctl(Of Control)(lHelp, "ctlMessages")
+                                                                         lCovered = Not lMessages.Visible OrElse lMessages.Bounds.IntersectsWith(DialogScript.Ctl(Of Control)(lHelp, "Panel1").Bounds)
                                                                          DialogScript.Ctl(Of TextBox)(f, "txtPropertyName").Text = "0CAL"
                                                                          DialogScript.Ctl(Of RadioButton)(f, "rdbtnValuehelp").Checked = True
                                                                          DialogScript.Click(DialogScript.Ctl(Of Control)(f, "ctlValueHelp"), "btnOK")
                                                                      End Sub).Run(Function() lDialog.ShowDialog())
         Assert.Equal(DialogResult.OK, lResult)
+        Assert.False(lCovered)
         Assert.Equal("0CALYEAR", lDialog.OutputValue)
         Assert.Equal("0COUNTRY", lPI.Node.GetAttribute("value"))
     End Sub

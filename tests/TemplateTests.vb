@@ -41,6 +41,18 @@ Public Class TemplateTests
     End Sub
 
     <Fact>
+    Public Sub J1_FirstUseListsEveryShownEntryAsFavourite()
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\WADWizard\WAD\WAD_TMPL", False)
+        Dim lListed As String() = Nothing
+        Call New DialogScript().On(Of WADdlgNewTemplate)(
+            Sub(f)
+                lListed = DialogScript.Ctl(Of ListView)(f, "lsvLayouts").Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text).ToArray()
+                DialogScript.Click(f, "btnCancel")
+            End Sub).Run(Function() WADdlgNewTemplate.Run(Nothing))
+        Assert.Equal({"BI_BLANK", "PT_CASUAL_USER", "TPL_TWO_COLUMN"}, lListed.OrderBy(Function(s) s).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub J1_BlankTemplateButtonGivesAnEmptyPage()
         Dim lTemplate = New DialogScript().On(Of WADdlgNewTemplate)(Sub(f) DialogScript.Click(f, "btnBlankTemplate")).Run(Function() WADdlgNewTemplate.Run(Nothing))
         Assert.True(lTemplate.IsNew)
@@ -168,6 +180,7 @@ Public Class TemplateTests
         Assert.Equal("50", lPage.SelectSingleNode("//bi:item[@name='ANALYSIS_ITEM_1']/bi:param[@name='ROW_LIMIT']/@value", NS).Value)
         Assert.Equal("Materials", lPage.SelectSingleNode("//h:head/h:title", NS).InnerText)
         Assert.Equal("text/html; charset=utf-8", lPage.SelectSingleNode("//h:head/h:meta[@http-equiv='Content-Type']/@content", NS).Value)
+        Assert.Equal("300", lPage.SelectSingleNode("//h:head/h:meta[@http-equiv='refresh']/@content", NS).Value)
     End Sub
 
     <Fact>
@@ -187,6 +200,22 @@ Public Class TemplateTests
         Assert.Equal("Enter the query the page shows.", lMessage)
         Assert.Equal("aborted", lResult)
         Assert.True(lTemplate.isInitialPattern())
+    End Sub
+
+    <Fact>
+    Public Sub J3_PreviewShowsTheExpansionAndStripEmptiesARootPattern()
+        Dim lTemplate As WebTemplate = NewPattern()
+        Dim lShown As Boolean
+        Dim lPreviewed As Boolean = New DialogScript().OnTitle(".txt", Sub(f)
+                                                                         lShown = True
+                                                                         f.Close()
+                                                                     End Sub).Run(Function() WADWizTemplateShared.PreviewExpandTemplate(lTemplate))
+        Assert.True(lPreviewed)
+        Assert.True(lShown)
+        lTemplate.SetXMLFromStringDirect(lTemplate.XML.SelectSingleNode("//bi:initialpattern", NS).OuterXml)
+        WADWizTemplateShared.StripInitialPattern(lTemplate)
+        Assert.Equal("bisp", lTemplate.XML.DocumentElement.LocalName)
+        Assert.Null(lTemplate.XML.SelectSingleNode("//bi:initialpattern", NS))
     End Sub
 
     <Fact>
