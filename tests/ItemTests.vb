@@ -79,26 +79,19 @@ Public Class ItemTests
         MainForm.LoadSample()
         Dim lBody As XmlElement = MainForm.Find("//h:body")
         Dim lItem As XmlElement = MainForm.NewItem("TEXT_ITEM")
-        Dim lOK = New DialogScript().On(Of WADdlgMaintainMItem)(Sub(f)
-                                                                   SetParameter(f, "CSS_CLASS", "HEADING")
-                                                                   DialogScript.Click(f, "btnOK")
-                                                               End Sub).Run(Function() WADdlgMaintainMItem.Run(lBody.OwnerDocument, lItem, lBody, Nothing))
+        Dim lSteps = Sub(f As WADdlgMaintainMItem)
+                         SetParameter(f, "CSS_CLASS", "HEADING")
+                         DialogScript.Click(f, "btnOK")
+                     End Sub
+        Dim lOK = New DialogScript().On(Of WADdlgMaintainMItem)(lSteps).Run(Function() WADdlgMaintainMItem.Run(lBody.OwnerDocument, lItem, lBody, Nothing))
         Assert.True(lOK)
         Assert.Same(lBody, lItem.ParentNode)
         Assert.Equal("HEADING", MainForm.Find("//bi:item[@type='TEXT_ITEM']/bi:param[@name='CSS_CLASS']").GetAttribute("value"))
-    End Sub
-
-    <Fact>
-    Public Sub J10_RunWithoutParentEditsTheItemAndWithoutItemShowsNothing()
-        MainForm.LoadSample()
-        Dim lBody As XmlElement = MainForm.Find("//h:body")
-        Dim lItem As XmlElement = MainForm.NewItem("TEXT_ITEM")
-        Dim lOK = New DialogScript().On(Of WADdlgMaintainMItem)(Sub(f)
-                                                                   SetParameter(f, "CSS_CLASS", "HEADING")
-                                                                   DialogScript.Click(f, "btnOK")
-                                                               End Sub).Run(Function() WADdlgMaintainMItem.Run(lBody.OwnerDocument, lItem, Nothing, Nothing))
-        Assert.True(lOK)
-        Assert.Equal("HEADING", CType(lItem.SelectSingleNode("bi:param[@name='CSS_CLASS']", com.sap.bi.et.wad.wadconst.BINamespaceManager.xmlnsmgr), XmlElement).GetAttribute("value"))
+        ' without a parent the item is edited where it is; without an item there is nothing to show
+        Dim lLoose As XmlElement = MainForm.NewItem("TEXT_ITEM")
+        Assert.True(New DialogScript().On(Of WADdlgMaintainMItem)(lSteps).Run(Function() WADdlgMaintainMItem.Run(lBody.OwnerDocument, lLoose, Nothing, Nothing)))
+        Assert.Null(lLoose.ParentNode)
+        Assert.Equal("HEADING", CType(lLoose.SelectSingleNode("bi:param[@name='CSS_CLASS']", com.sap.bi.et.wad.wadconst.BINamespaceManager.xmlnsmgr), XmlElement).GetAttribute("value"))
         Assert.False(New DialogScript().Run(Function() WADdlgMaintainMItem.Run(lBody.OwnerDocument, Nothing, lBody, Nothing)))
     End Sub
 
