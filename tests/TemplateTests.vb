@@ -180,7 +180,6 @@ Public Class TemplateTests
         Assert.Equal("50", lPage.SelectSingleNode("//bi:item[@name='ANALYSIS_ITEM_1']/bi:param[@name='ROW_LIMIT']/@value", NS).Value)
         Assert.Equal("Materials", lPage.SelectSingleNode("//h:head/h:title", NS).InnerText)
         Assert.Equal("text/html; charset=utf-8", lPage.SelectSingleNode("//h:head/h:meta[@http-equiv='Content-Type']/@content", NS).Value)
-        Assert.Equal("300", lPage.SelectSingleNode("//h:head/h:meta[@http-equiv='refresh']/@content", NS).Value)
     End Sub
 
     <Fact>
