@@ -81,7 +81,7 @@ Partial Class WADdlgCommandSequence
         '
         'btnMaintain
         '
-        Me.btnMaintain.Appearance = CType(0, Syncfusion.Windows.Forms.ButtonAppearance)
+        Me.btnMaintain.Appearance = Syncfusion.Windows.Forms.ButtonAppearance.Classic
         Me.btnMaintain.ComboEditBackColor = System.Drawing.Color.Empty
         Me.btnMaintain.FlatStyle = System.Windows.Forms.FlatStyle.System
         Me.btnMaintain.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -96,7 +96,7 @@ Partial Class WADdlgCommandSequence
         'btnOK
         '
         Me.btnOK.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.btnOK.Appearance = CType(0, Syncfusion.Windows.Forms.ButtonAppearance)
+        Me.btnOK.Appearance = Syncfusion.Windows.Forms.ButtonAppearance.Classic
         Me.btnOK.ComboEditBackColor = System.Drawing.Color.Empty
         Me.btnOK.FlatStyle = System.Windows.Forms.FlatStyle.System
         Me.btnOK.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -145,7 +145,7 @@ Partial Class WADdlgCommandSequence
         'btnHelp
         '
         Me.btnHelp.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.btnHelp.Appearance = CType(0, Syncfusion.Windows.Forms.ButtonAppearance)
+        Me.btnHelp.Appearance = Syncfusion.Windows.Forms.ButtonAppearance.Classic
         Me.btnHelp.ComboEditBackColor = System.Drawing.Color.Empty
         Me.btnHelp.Enabled = False
         Me.btnHelp.FlatStyle = System.Windows.Forms.FlatStyle.System
@@ -161,7 +161,7 @@ Partial Class WADdlgCommandSequence
         '
         'btnInsert
         '
-        Me.btnInsert.Appearance = CType(0, Syncfusion.Windows.Forms.ButtonAppearance)
+        Me.btnInsert.Appearance = Syncfusion.Windows.Forms.ButtonAppearance.Classic
         Me.btnInsert.ComboEditBackColor = System.Drawing.Color.Empty
         Me.btnInsert.FlatStyle = System.Windows.Forms.FlatStyle.System
         Me.btnInsert.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -175,7 +175,7 @@ Partial Class WADdlgCommandSequence
         '
         'btnDelete
         '
-        Me.btnDelete.Appearance = CType(0, Syncfusion.Windows.Forms.ButtonAppearance)
+        Me.btnDelete.Appearance = Syncfusion.Windows.Forms.ButtonAppearance.Classic
         Me.btnDelete.ComboEditBackColor = System.Drawing.Color.Empty
         Me.btnDelete.FlatStyle = System.Windows.Forms.FlatStyle.System
         Me.btnDelete.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -189,7 +189,7 @@ Partial Class WADdlgCommandSequence
         '
         'btnMvUp
         '
-        Me.btnMvUp.Appearance = CType(0, Syncfusion.Windows.Forms.ButtonAppearance)
+        Me.btnMvUp.Appearance = Syncfusion.Windows.Forms.ButtonAppearance.Classic
         Me.btnMvUp.ComboEditBackColor = System.Drawing.Color.Empty
         Me.btnMvUp.Dock = System.Windows.Forms.DockStyle.Fill
         Me.btnMvUp.FlatStyle = System.Windows.Forms.FlatStyle.System
@@ -203,7 +203,7 @@ Partial Class WADdlgCommandSequence
         '
         'btnMvDown
         '
-        Me.btnMvDown.Appearance = CType(0, Syncfusion.Windows.Forms.ButtonAppearance)
+        Me.btnMvDown.Appearance = Syncfusion.Windows.Forms.ButtonAppearance.Classic
         Me.btnMvDown.ComboEditBackColor = System.Drawing.Color.Empty
         Me.btnMvDown.Dock = System.Windows.Forms.DockStyle.Fill
         Me.btnMvDown.FlatStyle = System.Windows.Forms.FlatStyle.System
@@ -218,7 +218,7 @@ Partial Class WADdlgCommandSequence
         'btnCancel
         '
         Me.btnCancel.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.btnCancel.Appearance = CType(0, Syncfusion.Windows.Forms.ButtonAppearance)
+        Me.btnCancel.Appearance = Syncfusion.Windows.Forms.ButtonAppearance.Classic
         Me.btnCancel.ComboEditBackColor = System.Drawing.Color.Empty
         Me.btnCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.btnCancel.FlatStyle = System.Windows.Forms.FlatStyle.System
@@ -233,7 +233,7 @@ Partial Class WADdlgCommandSequence
         '
         'btnDeleteAll
         '
-        Me.btnDeleteAll.Appearance = CType(0, Syncfusion.Windows.Forms.ButtonAppearance)
+        Me.btnDeleteAll.Appearance = Syncfusion.Windows.Forms.ButtonAppearance.Classic
         Me.btnDeleteAll.ComboEditBackColor = System.Drawing.Color.Empty
         Me.btnDeleteAll.FlatStyle = System.Windows.Forms.FlatStyle.System
         Me.btnDeleteAll.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
