@@ -1,4 +1,4 @@
-' Stand-in for the button appearance enum of the paid control package the designer's button wrapper uses (only the values the designer files set).
+' Stand-in for the button appearance enum of the Syncfusion Windows Forms controls (Syncfusion.Windows.Forms) the designer's button wrapper uses (only the values the designer files set).
 Imports System
 Imports System.Xml
 Imports System.Collections

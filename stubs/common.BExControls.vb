@@ -10,8 +10,8 @@ Namespace com.sap.bi.et.common.BExControls
         ''' <summary>Original back colours of the controls highlighted now.</summary>
         Private Shared ReadOnly smMarked As New Dictionary(Of Global.System.Windows.Forms.Control, Color)
 
-        ''' <summary>Marks the child control of that name (any depth when iFlag) and clears the mark of every other child; "" clears all.</summary>
-        Public Shared Sub HighLightChildren(iParent As Global.System.Windows.Forms.Control, iName As String, iFlag As Boolean)
+        ''' <summary>Marks the child control of that name (any depth when iRecursive) and clears the mark of every other child; "" clears all.</summary>
+        Public Shared Sub HighLightChildren(iParent As Global.System.Windows.Forms.Control, iName As String, iRecursive As Boolean)
             If iParent Is Nothing Then Return
             For Each lChild As Global.System.Windows.Forms.Control In iParent.Controls
                 If Not String.IsNullOrEmpty(iName) AndAlso String.Equals(lChild.Name, iName, StringComparison.OrdinalIgnoreCase) Then
@@ -25,7 +25,7 @@ Namespace com.sap.bi.et.common.BExControls
                     lChild.BackColor = smMarked(lChild)
                     Forget(lChild, EventArgs.Empty)
                 End If
-                If iFlag Then HighLightChildren(lChild, iName, iFlag)
+                If iRecursive Then HighLightChildren(lChild, iName, iRecursive)
             Next
         End Sub
         Private Shared Sub Forget(sender As Object, e As EventArgs)

@@ -154,14 +154,14 @@ Namespace com.sap.bi.et.wad.WADServices
         ''' <summary>
         ''' The nearest BI context element around the node: the node itself or its nearest
         ''' ancestor that is a bi:item, bi:command, bi:data_provider, bi:cmd_item_parameters or
-        ''' bi:cmd_data_provider_parameters. With iFlag True the node itself is skipped (the
+        ''' bi:cmd_data_provider_parameters. With iSkipSelf True the node itself is skipped (the
         ''' context enclosing it). Nothing when there is none.
         ''' </summary>
-        Public Shared Function GetBIContextElement(iNode As XmlNode, Optional iFlag As Boolean = False) As XmlElement
+        Public Shared Function GetBIContextElement(iNode As XmlNode, Optional iSkipSelf As Boolean = False) As XmlElement
             Dim lNode As XmlNode = iNode
             If TypeOf lNode Is XmlDocument Then lNode = CType(lNode, XmlDocument).DocumentElement
             If TypeOf lNode Is XmlAttribute Then lNode = CType(lNode, XmlAttribute).OwnerElement
-            If iFlag AndAlso lNode IsNot Nothing Then lNode = lNode.ParentNode
+            If iSkipSelf AndAlso lNode IsNot Nothing Then lNode = lNode.ParentNode
             While lNode IsNot Nothing
                 If lNode.NodeType = XmlNodeType.Element AndAlso lNode.NamespaceURI = NS _
                    AndAlso Array.IndexOf(sContextNames, lNode.LocalName) >= 0 Then

@@ -21,10 +21,10 @@ Namespace com.sap.bi.et.wad
             Return If(lResult = DialogResult.Yes, MsgBoxResult.Yes, MsgBoxResult.No)
         End Function
         ''' <summary>A warning (title, text); a text key in the title slot (e.g. "A40") gives the standard title.</summary>
-        Public Shared Sub Warning(iArg1 As String, iArg2 As String)
-            Dim lTitle As String = iArg1
-            If IsTextKey(iArg1) Then lTitle = wadconst.WADR3Text.WADText(iArg1, "Warning")
-            MessageBox.Show(Owner(), iArg2, lTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+        Public Shared Sub Warning(iTitle As String, iText As String)
+            Dim lTitle As String = iTitle
+            If IsTextKey(iTitle) Then lTitle = wadconst.WADR3Text.WADText(iTitle, "Warning")
+            MessageBox.Show(Owner(), iText, lTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Sub
         Private Shared Function IsTextKey(iText As String) As Boolean
             If String.IsNullOrEmpty(iText) OrElse iText.Length > 3 Then Return False
