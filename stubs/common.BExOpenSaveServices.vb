@@ -5,7 +5,7 @@ Imports System.Collections
 
 Namespace com.sap.bi.et.common.BExOpenSaveServices
     ''' <summary>The object chosen in an open dialog: its type and technical name.</summary>
-    Public Class Inferred_OSObjectInfo
+    Public Class OSObjectInfo
         Private ReadOnly mType As Global.com.sap.bi.et.common.BExObjects.BExObjectType
         Private ReadOnly mTechName As String
 
@@ -26,12 +26,12 @@ Namespace com.sap.bi.et.common.BExOpenSaveServices
     End Class
     ''' <summary>What an open dialog returns.</summary>
     Public Class OSOpenResult
-        Private ReadOnly mInfo As Inferred_OSObjectInfo
+        Private ReadOnly mInfo As OSObjectInfo
 
-        Public Sub New(iInfo As Inferred_OSObjectInfo)
+        Public Sub New(iInfo As OSObjectInfo)
             mInfo = iInfo
         End Sub
-        Public ReadOnly Property SelectedObjectInfo As Global.com.sap.bi.et.common.BExOpenSaveServices.Inferred_OSObjectInfo
+        Public ReadOnly Property SelectedObjectInfo As Global.com.sap.bi.et.common.BExOpenSaveServices.OSObjectInfo
             Get
                 Return mInfo
             End Get

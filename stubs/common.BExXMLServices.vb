@@ -53,11 +53,11 @@ Namespace com.sap.bi.et.common.BExXMLServices
             ReplaceByResult(RunTransform(lXslt, iArgs))
             Return Me
         End Function
-        Public Sub TransformInplaceByRule(iRule As Global.com.sap.bi.et.common.BExXMLServices.Inferred_XsltRule, iArgs As Global.com.sap.bi.et.common.BExXMLServices.BExXSLTArgumentList)
+        Public Sub TransformInplaceByRule(iRule As Global.com.sap.bi.et.common.BExXMLServices.XsltRule, iArgs As Global.com.sap.bi.et.common.BExXMLServices.BExXSLTArgumentList)
             ReplaceByResult(RunTransform(iRule.Transform, iArgs))
         End Sub
         ''' <summary>Transforms the document with a rule whose output is text, not XML.</summary>
-        Public Function TransformByRuleNONXML(iRule As Global.com.sap.bi.et.common.BExXMLServices.Inferred_XsltRule, iArgs As Global.com.sap.bi.et.common.BExXMLServices.BExXSLTArgumentList) As Global.com.sap.bi.et.common.BExXMLServices.BExTextDoc
+        Public Function TransformByRuleNONXML(iRule As Global.com.sap.bi.et.common.BExXMLServices.XsltRule, iArgs As Global.com.sap.bi.et.common.BExXMLServices.BExXSLTArgumentList) As Global.com.sap.bi.et.common.BExXMLServices.BExTextDoc
             Return New BExTextDoc(RunTransform(iRule.Transform, iArgs))
         End Function
         Public Sub LoadFileFN(iFileName As String)
@@ -191,7 +191,7 @@ Namespace com.sap.bi.et.common.BExXMLServices
         End Sub
     End Class
     ''' <summary>A transformation rule: a compiled stylesheet.</summary>
-    Public Class Inferred_XsltRule
+    Public Class XsltRule
         Friend ReadOnly Transform As XslCompiledTransform
         ''' <summary>Compiles the stylesheet file.</summary>
         Friend Sub New(iFileName As String)

@@ -26,8 +26,8 @@ Namespace com.sap.bi.et.common.F4Service
     Public Class IF_F4StandardInterfaces
         ''' <summary>A service that turns the old value into the new one through its dialog.</summary>
         Public Class F4DialogReturnValueService
-            Private ReadOnly mDialog As Inferred_F4DialogReturnValueDelegate
-            Public Sub New(iDialog As Global.com.sap.bi.et.common.F4Service.IF_F4StandardInterfaces.Inferred_F4DialogReturnValueDelegate)
+            Private ReadOnly mDialog As F4DialogReturnValueDelegate
+            Public Sub New(iDialog As Global.com.sap.bi.et.common.F4Service.IF_F4StandardInterfaces.F4DialogReturnValueDelegate)
                 mDialog = iDialog
             End Sub
             ''' <summary>Runs the dialog on the old value over the owner form; the new value.</summary>
@@ -37,8 +37,8 @@ Namespace com.sap.bi.et.common.F4Service
         End Class
         ''' <summary>A service that turns the old values into the new ones through its dialog.</summary>
         Public Class F4DialogReturnValuesService
-            Private ReadOnly mDialog As Inferred_F4DialogReturnValuesDelegate
-            Public Sub New(iDialog As Global.com.sap.bi.et.common.F4Service.IF_F4StandardInterfaces.Inferred_F4DialogReturnValuesDelegate)
+            Private ReadOnly mDialog As F4DialogReturnValuesDelegate
+            Public Sub New(iDialog As Global.com.sap.bi.et.common.F4Service.IF_F4StandardInterfaces.F4DialogReturnValuesDelegate)
                 mDialog = iDialog
             End Sub
             ''' <summary>Runs the dialog on the old values over the owner form; the new values.</summary>
@@ -46,7 +46,7 @@ Namespace com.sap.bi.et.common.F4Service
                 Return mDialog(iOld, iDlg)
             End Function
         End Class
-        Public Delegate Function Inferred_F4DialogReturnValueDelegate(iOldValue As String, iDlg As Global.System.Windows.Forms.Form) As String
-        Public Delegate Function Inferred_F4DialogReturnValuesDelegate(iOld As Object(), iDlg As Global.System.Windows.Forms.Form) As Object()
+        Public Delegate Function F4DialogReturnValueDelegate(iOldValue As String, iDlg As Global.System.Windows.Forms.Form) As String
+        Public Delegate Function F4DialogReturnValuesDelegate(iOld As Object(), iDlg As Global.System.Windows.Forms.Form) As Object()
     End Class
 End Namespace

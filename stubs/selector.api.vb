@@ -8,7 +8,7 @@ Imports System.Collections.Generic
 
 Namespace com.sap.bi.et.selector.api
     ''' <summary>What is selected on: the characteristic (infoobject) and how values may be chosen.</summary>
-    Public Class Inferred_SelSelectionObject
+    Public Class SelSelectionObject
         Private ReadOnly mTechName As String
         Friend Multiplicity As SELTMultiplicity = SELTMultiplicity.SingleValue
         Friend RangeMult As SELTMultiplicity = SELTMultiplicity.SingleValue
@@ -180,7 +180,7 @@ Namespace com.sap.bi.et.selector.api
 
     Public Class SelContext
         Implements Global.com.sap.bi.et.selector.api.ISelContext
-        Private ReadOnly mSelectionObject As Inferred_SelSelectionObject
+        Private ReadOnly mSelectionObject As SelSelectionObject
         Private ReadOnly mSelections As New SelFullSelectedValues
         Friend ReadOnly InfoProvider As String
         Friend Caller As SELTCaller
@@ -191,10 +191,10 @@ Namespace com.sap.bi.et.selector.api
 
         Friend Sub New(ByVal iCaller As SELTCaller, ByVal iInfoObject As String, ByVal iInfoProvider As String)
             Caller = iCaller
-            mSelectionObject = New Inferred_SelSelectionObject(iInfoObject)
+            mSelectionObject = New SelSelectionObject(iInfoObject)
             InfoProvider = If(iInfoProvider, "")
         End Sub
-        Public ReadOnly Property SelectionObject As Global.com.sap.bi.et.selector.api.Inferred_SelSelectionObject
+        Public ReadOnly Property SelectionObject As Global.com.sap.bi.et.selector.api.SelSelectionObject
             Get
                 Return mSelectionObject
             End Get

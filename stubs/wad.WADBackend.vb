@@ -345,7 +345,7 @@ Namespace com.sap.bi.et.wad.WADBackend
         Public Shared Function OpenObjects(iOwner As Global.System.Windows.Forms.Form, iTypes As Global.com.sap.bi.et.common.BExObjects.BExObjectType(), iPreselected As Global.com.sap.bi.et.common.BExObjects.BExObjectType) As Global.com.sap.bi.et.common.BExOpenSaveServices.OSOpenResult
             Dim lType As BExObjectType, lName As String = "", lText As String = ""
             If Not OSDialog.Pick(iOwner, iTypes, iPreselected, Nothing, lType, lName, lText) Then Return Nothing
-            Return New Global.com.sap.bi.et.common.BExOpenSaveServices.OSOpenResult(New Global.com.sap.bi.et.common.BExOpenSaveServices.Inferred_OSObjectInfo(lType, lName))
+            Return New Global.com.sap.bi.et.common.BExOpenSaveServices.OSOpenResult(New Global.com.sap.bi.et.common.BExOpenSaveServices.OSObjectInfo(lType, lName))
         End Function
     End Class
 End Namespace

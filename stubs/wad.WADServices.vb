@@ -7,7 +7,7 @@ Imports com.sap.bi.et.wad.wadconst
 
 Namespace com.sap.bi.et.wad.WADServices
     ''' <summary>The parameter types of the metadata (metadata.xml, attribute type of a param).</summary>
-    Public Enum Inferred_ParamType
+    Public Enum ParameterType
         TEXT
         URN
         URL
@@ -191,15 +191,15 @@ Namespace com.sap.bi.et.wad.WADServices
                 Return mDef.GetAttribute("f4")
             End Get
         End Property
-        Public ReadOnly Property ParamType As Global.com.sap.bi.et.wad.WADServices.Inferred_ParamType
+        Public ReadOnly Property ParamType As Global.com.sap.bi.et.wad.WADServices.ParameterType
             Get
                 Dim lType As Object = Nothing
                 Try
-                    lType = [Enum].Parse(GetType(Inferred_ParamType), TypeName, True)
+                    lType = [Enum].Parse(GetType(ParameterType), TypeName, True)
                 Catch ex As ArgumentException
-                    lType = Inferred_ParamType.STRING
+                    lType = ParameterType.STRING
                 End Try
-                Return CType(lType, Inferred_ParamType)
+                Return CType(lType, ParameterType)
             End Get
         End Property
         Public ReadOnly Property MANDATORY As Boolean
@@ -277,7 +277,7 @@ Namespace com.sap.bi.et.wad.WADServices
                 Return mName
             End Get
         End Property
-        Public ReadOnly Property PARAMTYPE As Global.com.sap.bi.et.wad.WADServices.Inferred_ParamType
+        Public ReadOnly Property PARAMTYPE As Global.com.sap.bi.et.wad.WADServices.ParameterType
             Get
                 Return mMD.ParamType
             End Get

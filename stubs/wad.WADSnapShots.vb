@@ -5,7 +5,7 @@ Imports System.Xml
 Imports System.Collections
 
 Namespace com.sap.bi.et.wad.WADSnapShots
-    Public Class Inferred_UDSnapshot
+    Public Class UDSnapshot
         Friend Kind As String
         Friend Description As String
         Friend DocumentText As String
@@ -19,11 +19,11 @@ Namespace com.sap.bi.et.wad.WADSnapShots
     End Class
     Public Class UDController
         ''' <summary>The steps stored through the templates of the factory that uses this controller.</summary>
-        Friend ReadOnly Steps As New Generic.List(Of Inferred_UDSnapshot)
+        Friend ReadOnly Steps As New Generic.List(Of UDSnapshot)
         Public Sub New()
         End Sub
-        Public Shared Function MakeNewSnapshot(iTemplate As Global.com.sap.bi.et.wad.pageobjects.WebTemplate, iKind As String, iDescription As String) As Global.com.sap.bi.et.wad.WADSnapShots.Inferred_UDSnapshot
-            Dim lSnap As New Inferred_UDSnapshot
+        Public Shared Function MakeNewSnapshot(iTemplate As Global.com.sap.bi.et.wad.pageobjects.WebTemplate, iKind As String, iDescription As String) As Global.com.sap.bi.et.wad.WADSnapShots.UDSnapshot
+            Dim lSnap As New UDSnapshot
             lSnap.Kind = iKind
             lSnap.Description = iDescription
             lSnap.DocumentText = iTemplate.XML.OuterXml

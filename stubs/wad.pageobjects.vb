@@ -311,7 +311,7 @@ Namespace com.sap.bi.et.wad.pageobjects
             If mTexts IsNot Nothing Then mTexts.WriteBack()
             mTexts = Nothing
         End Sub
-        Public Sub StoreStep(iSnapshot As Global.com.sap.bi.et.wad.WADSnapShots.Inferred_UDSnapshot)
+        Public Sub StoreStep(iSnapshot As Global.com.sap.bi.et.wad.WADSnapShots.UDSnapshot)
             If mController IsNot Nothing AndAlso iSnapshot IsNot Nothing Then mController.Steps.Add(iSnapshot)
         End Sub
         Public Sub RaiseEventTemplateChanged()

@@ -9,10 +9,10 @@ Namespace com.sap.bi.et.wad.rules
     ''' executeCommand({...}); line a command (stylesheet data/rules/Command2Javascript.xsl).
     ''' </summary>
     Public Class Command2Javascript
-        Private Shared sRule As Global.com.sap.bi.et.common.BExXMLServices.Inferred_XsltRule
-        Public Shared ReadOnly Property Rule As Global.com.sap.bi.et.common.BExXMLServices.Inferred_XsltRule
+        Private Shared sRule As Global.com.sap.bi.et.common.BExXMLServices.XsltRule
+        Public Shared ReadOnly Property Rule As Global.com.sap.bi.et.common.BExXMLServices.XsltRule
             Get
-                If sRule Is Nothing Then sRule = New Global.com.sap.bi.et.common.BExXMLServices.Inferred_XsltRule(StubData.DataPath("rules", "Command2Javascript.xsl"))
+                If sRule Is Nothing Then sRule = New Global.com.sap.bi.et.common.BExXMLServices.XsltRule(StubData.DataPath("rules", "Command2Javascript.xsl"))
                 Return sRule
             End Get
         End Property
@@ -23,10 +23,10 @@ Namespace com.sap.bi.et.wad.rules
     ''' (stylesheet data/rules/Generic2Compact.xsl, tag labels from its TAGLISTFILE parameter).
     ''' </summary>
     Public Class Generic2Compact
-        Private Shared sRule As Global.com.sap.bi.et.common.BExXMLServices.Inferred_XsltRule
-        Public Shared ReadOnly Property Rule As Global.com.sap.bi.et.common.BExXMLServices.Inferred_XsltRule
+        Private Shared sRule As Global.com.sap.bi.et.common.BExXMLServices.XsltRule
+        Public Shared ReadOnly Property Rule As Global.com.sap.bi.et.common.BExXMLServices.XsltRule
             Get
-                If sRule Is Nothing Then sRule = New Global.com.sap.bi.et.common.BExXMLServices.Inferred_XsltRule(StubData.DataPath("rules", "Generic2Compact.xsl"))
+                If sRule Is Nothing Then sRule = New Global.com.sap.bi.et.common.BExXMLServices.XsltRule(StubData.DataPath("rules", "Generic2Compact.xsl"))
                 Return sRule
             End Get
         End Property

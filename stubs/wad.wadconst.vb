@@ -61,14 +61,14 @@ Namespace com.sap.bi.et.wad.wadconst
         End Class
         ''' <summary>The designer's keyboard short cuts: F1 help, F2 switches the list view.</summary>
         Public Class KeyShortCuts
-            Private Shared ReadOnly smHelp As New Inferred_KeyShortCut(Keys.F1, Keys.None)
-            Private Shared ReadOnly smListView As New Inferred_KeyShortCut(Keys.F2, Keys.None)
-            Public Shared ReadOnly Property cHelpGlobal As Global.com.sap.bi.et.wad.wadconst.Inferred_KeyShortCut
+            Private Shared ReadOnly smHelp As New KeyShortCut(Keys.F1, Keys.None)
+            Private Shared ReadOnly smListView As New KeyShortCut(Keys.F2, Keys.None)
+            Public Shared ReadOnly Property cHelpGlobal As Global.com.sap.bi.et.wad.wadconst.KeyShortCut
                 Get
                     Return smHelp
                 End Get
             End Property
-            Public Shared ReadOnly Property cChangeListViewLayout As Global.com.sap.bi.et.wad.wadconst.Inferred_KeyShortCut
+            Public Shared ReadOnly Property cChangeListViewLayout As Global.com.sap.bi.et.wad.wadconst.KeyShortCut
                 Get
                     Return smListView
                 End Get
@@ -76,7 +76,7 @@ Namespace com.sap.bi.et.wad.wadconst
         End Class
     End Class
     ''' <summary>A key with its modifiers.</summary>
-    Public Class Inferred_KeyShortCut
+    Public Class KeyShortCut
         Private ReadOnly mKey As Keys
         Private ReadOnly mModifiers As Keys
         Friend Sub New(iKey As Keys, iModifiers As Keys)
