@@ -31,13 +31,11 @@ Public Class WADPreviousNodeServices
         Select Case vBIConextElement.LocalName
             Case "command"
                 Dim vCommandType As String = vBIConextElement.GetAttribute("type")
-                Dim vCommandTree As XmlElement = WADsMDItemMetaDataParameter.GetMDItemDefaultTree(vCommandType)
-                Return vCommandTree
+                Return WADsMDItemMetaDataParameter.GetMDItemDefaultTree(vCommandType)
 
             Case "data_provider"
                 Dim vProviderType As String = vBIConextElement.GetAttribute("type")
-                Dim vProviderTree As XmlElement = WADsMDItemMetaDataParameter.GetMDItemDefaultTree(vProviderType)
-                Return vProviderTree
+                Return WADsMDItemMetaDataParameter.GetMDItemDefaultTree(vProviderType)
 
             Case "item"
                 Return WebLibItemFactory.getMergedPreviousNode(vBIConextElement)

@@ -196,8 +196,7 @@ Public Class WADSelectorHost
             Get
                 ' While a wildcard is present the virtual path always wins, so values assigned
                 ' through the setter are stored but not returned. For example,
-                ' SingleValueXPath = Nothing at 382 still leaves the virtual path visible at
-                ' 410.
+                ' SingleValueXPath = Nothing still leaves the virtual path visible.
                 If Me.HasWildCard Then
                     Return lVirtualPath
                 Else

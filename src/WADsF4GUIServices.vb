@@ -73,8 +73,7 @@ Public Class WADsF4GUIServices
                 lSplit = iOldValue.Split(":"c)
                 If lSplit.Length >= 2 Then
                     If lSplit.Length > 2 Then appl.Log.Trace.Fail("Split Value Length > 2")
-                    Dim lO As Object = lSplit.GetValue(0)
-                    Dim lS As String = CType(lO, String)
+                    Dim lS As String = CType(lSplit.GetValue(0), String)
                     Select Case lS
                         Case "INFOPROVIDER"
                             lTypeString = BExObjectConversions.ObjType2ObjTypeString(BExObjectType.InfoProvider)
@@ -450,8 +449,8 @@ Public Class WADsF4GUIServices
                 Log.Debug.Exception(ex)
                 Return iOldValue
             End Try
-            ' Large data is taken out before the fragment is built. It is put back at 434 on the
-            ' edited copy.
+            ' Large data is taken out before the fragment is built. It is put back on the edited
+            ' copy further down.
             WADsLargeData.extractLargeData(lNewXMLDoc)
 
             lBiXMLDoc = WADServices.WADsBIXDoc.MakeBIXMLFragmentRootXMLDocument(lNewXMLDoc.OuterXml())
@@ -833,7 +832,7 @@ Public Class WADsF4GUIServices
 
 
             ' Reset before each selector call so that a flag left set by an earlier call cannot
-            ' send this call to the classic value help at 735.
+            ' send this call to the classic value help below.
             WADServices.WADF4HelpProvider.EnforceStructureCall = False
 
             If WADServices.WADSelectorIntegration.IsSelectorTriggerParameter(lContextType, lPI) AndAlso WADServices.WADSelectorIntegration.IsSelectorContextProvided(lPI) = True Then
@@ -880,12 +879,11 @@ Public Class WADsF4GUIServices
                 End If
             End If
             ' Open-dialog metadata is handled before any F4 type. Every branch returns except a
-            ' cancelled "HT", which drops to the Return Nothing at 806.
+            ' cancelled "HT", which drops to the Return Nothing after the Select.
             If lMDPARAM.IsOpenDialog() Then
                 Select Case lMDPARAM.OD_Type()
                     Case "VW"
                         Dim lCurVal As String = lPI.Value
-                        Dim lC2 As String = lC2
                         If OpenView(lPI) Then
                             Dim lLRV(1) As Object
                             lLRV(0) = lPI
@@ -895,7 +893,7 @@ Public Class WADsF4GUIServices
                         End If
                     Case "HT"
                         Dim lCurVal As String = lPI.Value
-                        Dim lC1 As String = lC1
+                        Dim lC1 As String
                         Dim lC2 As String
                         If OpenTemplate(lCurVal, lC1, lC2) Then
                             lPI.setValue(lCurVal, lC1)
@@ -906,7 +904,6 @@ Public Class WADsF4GUIServices
                         End If
                     Case "SO"
                         Dim lCurVal As String = lPI.Value
-                        Dim lC2 As String = lC2
                         If OpenFilter(lPI) Then
                             Dim lLRV(1) As Object
                             lLRV(0) = lPI
@@ -988,8 +985,8 @@ Public Class WADsF4GUIServices
                     Return lLRV
                 Case "ET"
                     ' Escape HTML Text 
-                    Dim l As Xml.XmlElement = lPI.ContextNode
-                    log.Debug.Assert(l IsNot Nothing)
+                    Dim lCN As Xml.XmlElement = lPI.ContextNode
+                    log.Debug.Assert(lCN IsNot Nothing)
                     If iDlg Is Nothing Then iDlg = Common.BExControls.BExWindowController.MainForm
                     If lPI.Node Is Nothing Then lPI.AssureNodeCreated()
                     If TypeOf (lPI.Node.OwnerDocument()) Is BExXMLServices.BExXMLDoc Then
@@ -1010,8 +1007,8 @@ Public Class WADsF4GUIServices
                         End If
                     End If
                 Case "FN"
-                    Dim l As Xml.XmlElement = lPI.ContextNode
-                    log.Debug.Assert(l IsNot Nothing)
+                    Dim lCN As Xml.XmlElement = lPI.ContextNode
+                    log.Debug.Assert(lCN IsNot Nothing)
                     If iDlg Is Nothing Then iDlg = Common.BExControls.BExWindowController.MainForm
                     If lPI.Node Is Nothing Then lPI.AssureNodeCreated()
                     If TypeOf (lPI.Node.OwnerDocument()) Is BExXMLServices.BExXMLDoc Then
