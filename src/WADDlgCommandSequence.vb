@@ -408,7 +408,7 @@ Partial Public Class WADdlgCommandSequence
 
     End Function
 
-    Private Sub btnHelp_Click(ByVal sender As System.Object, ByVal ex As System.EventArgs) _
+    Private Sub btnHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
             Handles btnHelp.Click
         If Not lsvCommands.SelectedItems Is Nothing Then
             If lsvCommands.SelectedItems.Count = 0 Then Return

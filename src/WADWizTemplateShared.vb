@@ -470,9 +470,7 @@ Public Class WADWizTemplateShared
                 If Not File.Exists(l) Then Log.Trace.Fail("requested file does not exist!", "") : Return Nothing
                 Dim ldoc As Xml.XmlDocument = New BExXMLDoc
                 ldoc.Load(l)
-                Dim lPatDP As Xml.XmlNode = ldoc.SelectSingleNode("//tw:dialogpath[@name='" & iTypeName & "']", wadconst.BINamespaceManager.xmlnsmgr)
-
-                Return lPatDP
+                Return ldoc.SelectSingleNode("//tw:dialogpath[@name='" & iTypeName & "']", wadconst.BINamespaceManager.xmlnsmgr)
             Catch ex As Exception
                 Log.Debug.Exception("$ Error accessing file: " & l, ex)
                 Return Nothing
@@ -568,10 +566,10 @@ Public Class WADWizTemplateShared
         Dim lsFName As String
         Dim ldeCe As wadConst.WADcMetadata.MITEMDataEntry
         ldeCe = WADcMetadata.getItemData(iTypeName, "PTT", -1)
-        Dim lCache As Boolean = Common.BExRegistryServices.RegistryGetBool("WAD", "AlwaysReloadThePatternWizardFile", False)
+        Dim lAlwaysReload As Boolean = Common.BExRegistryServices.RegistryGetBool("WAD", "AlwaysReloadThePatternWizardFile", False)
         ' A metadata PTT entry wins over the disk file unless the registry flag is set. A
         ' malformed entry is logged, and the disk file is tried next.
-        If Not ldeCe Is Nothing And Not lCache Then
+        If Not ldeCe Is Nothing And Not lAlwaysReload Then
             Dim lxml As String = ldeCe.Data
             Try
                 Dim ldoc As New BExXMLDoc

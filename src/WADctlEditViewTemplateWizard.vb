@@ -101,7 +101,7 @@ Partial Public Class WADctlEditViewTemplateWizard
 
     ' Change for OSS  469286, during the expansion of the template, suddenly there was not contentype anymore...
     Private Sub AdjustMetaTagIfNecessary(ByRef iRootElement As XmlNode)
-        Dim lRootElement As XmlElement = Nothing
+        Dim lMetaElement As XmlElement = Nothing
 
         ' The leading // makes the search cover the whole document, not only nodes below
         ' iRootElement.
@@ -118,7 +118,7 @@ Partial Public Class WADctlEditViewTemplateWizard
                     If String.Equals(lAttrib, "Content-Type", StringComparison.OrdinalIgnoreCase) Then
                         ' Only the Content-Type meta is reused and overwritten below; others,
                         ' such as a refresh meta, stay as they are.
-                        lRootElement = lElement
+                        lMetaElement = lElement
                         lFound = True
                         Exit For
                     End If
@@ -127,22 +127,22 @@ Partial Public Class WADctlEditViewTemplateWizard
         End If
 
         If Not lFound Then
-            Dim lList As XmlNode = iRootElement.SelectSingleNode("//h:head", BINamespaceManager.xmlnsmgr)
-            If (Not lList Is Nothing AndAlso TypeOf (lList) Is XmlElement) Then
+            Dim lHeadNode As XmlNode = iRootElement.SelectSingleNode("//h:head", BINamespaceManager.xmlnsmgr)
+            If (Not lHeadNode Is Nothing AndAlso TypeOf (lHeadNode) Is XmlElement) Then
 
-                Dim lHead As XmlElement = CType(lList, XmlElement)
+                Dim lHead As XmlElement = CType(lHeadNode, XmlElement)
                 ' A new meta is created in the HTML 4 namespace and appended as the last child of
                 ' head.
                 Dim lNewElement As XmlElement = lHead.OwnerDocument.CreateElement("meta", "http://www.w3.org/TR/REC-html40")
                 lHead.AppendChild(lNewElement)
-                lRootElement = lNewElement
+                lMetaElement = lNewElement
             Else
                 Log.Trace.Fail("Template has no Head Tag. Can not adjust Meta Tag!", "")
             End If
         End If
         ' Change for OSS 469286
-        lRootElement.SetAttribute("http-equiv", "Content-Type")
-        lRootElement.SetAttribute("content", "text/html; charset=utf-8")
+        lMetaElement.SetAttribute("http-equiv", "Content-Type")
+        lMetaElement.SetAttribute("content", "text/html; charset=utf-8")
 
     End Sub
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click

@@ -33,7 +33,7 @@ Partial Public Class WADctlMessageDisplay
     ''' Filling with Nothing removes the designer's sample row and hides the control until messages
     ''' arrive.
     ''' </summary>
-    Private Sub frmAlterStyle_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub WADctlMessageDisplay_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         lsvMsg.LargeImageList = BExSharedImageList.SmallImageList
         lsvMsg.SmallImageList = BExSharedImageList.SmallImageList
         lcoMsg.Text = WADR3Text.WADText("740", "No.")

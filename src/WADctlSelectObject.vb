@@ -432,8 +432,6 @@ Partial Friend Class WADctlSelectObject
     End Function
 
     Friend Overridable Function MakeTreeNode(ByVal iNode As XmlNode) As ATreeNode
-        Dim newAcTreeNode As ATreeNode
-
         Dim iCaption As String
         Dim iDescription As String
         Dim iHidden As Boolean
@@ -494,10 +492,9 @@ Partial Friend Class WADctlSelectObject
                 iCaption = iTypeName
             End If
         End If
-        newAcTreeNode = New ATreeNode(iCaption, iImgSmallName, iImgLargeName, iTypeName, _
+        Return New ATreeNode(iCaption, iImgSmallName, iImgLargeName, iTypeName, _
                                       iBackColor, iDescription, iTreeOnly, _
                                         iImgSmallIndex, iImgLargeIndex, Not iHidden)
-        Return newAcTreeNode
     End Function
 
     Private Name2IndexSmall As New Hashtable
@@ -723,7 +720,7 @@ Partial Friend Class WADctlSelectObject
         End If
     End Sub
 
-    Private Sub lsvLayout_AfterSelect(ByVal sender As Object, ByVal e As System.EventArgs) Handles lsvLayouts.SelectedIndexChanged
+    Private Sub lsvLayouts_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lsvLayouts.SelectedIndexChanged
         Dim selected As ListViewItem
 
         ' SelectedIndexChanged fires once for the deselection and again for the new selection.
@@ -873,14 +870,14 @@ Partial Friend Class WADctlSelectObject
         If tabObjectsSelection.SelectedTab Is tpgList Then
             Dim Name As String = GetSelectedListItem()
             If Name IsNot Nothing Then
-                SelectedTypeName = CType(Name, String)
+                SelectedTypeName = Name
             Else
                 SelectedTypeName = Nothing
             End If
         ElseIf tabObjectsSelection.SelectedTab Is tpgTree Then
             Dim Name As String = GetSelectedTreeItem()
             If Name IsNot Nothing Then
-                SelectedTypeName = CType(Name, String)
+                SelectedTypeName = Name
             Else
                 SelectedTypeName = Nothing
             End If
@@ -903,10 +900,10 @@ Partial Friend Class WADctlSelectObject
         ElseIf tabObjectsSelection.SelectedTab Is tpgTree Then
             Dim selectedNode As ATreeNode = GetSelectedTreeNode()
             If selectedNode IsNot Nothing Then
-                SetNodeInformation(CType(selectedNode, ATreeNode).CAPTION, _
-                                   CType(selectedNode, ATreeNode).Typename, _
-                                   CType(selectedNode, ATreeNode).DESCRIPTION, _
-                                   CType(selectedNode, ATreeNode).LargeImage)
+                SetNodeInformation(selectedNode.CAPTION, _
+                                   selectedNode.Typename, _
+                                   selectedNode.DESCRIPTION, _
+                                   selectedNode.LargeImage)
             Else
                 SetNodeInformation("", "", "", Nothing)
             End If

@@ -8,7 +8,7 @@ Public Class WADctlValueHelpDisplay
     Private mList As IList
     Private mSelectedObjectIndex As Int32 = 0
 
-    Private Sub frmAlterStyle_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub WADctlValueHelpDisplay_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         FillAttributes()
         m_Initialized = True
         Me.ResumeLayout(True)

@@ -347,9 +347,9 @@ Public Class WADdlgBICommandWizard
 
         If mCommandNode Is Nothing Then Exit Sub
         If Not WADcCommand.IsSetMItemParameterCommand(mCommandNode) Then Exit Sub
-        Dim icn As System.Xml.XmlElement = WADcCommand.getMItemParameterNode(mCommandNode)
-        If icn Is Nothing Then Exit Sub
-        WADsBIXDoc.RemoveSpuriosBIParamChildNodes(icn)
+        Dim lParameterNode As System.Xml.XmlElement = WADcCommand.getMItemParameterNode(mCommandNode)
+        If lParameterNode Is Nothing Then Exit Sub
+        WADsBIXDoc.RemoveSpuriosBIParamChildNodes(lParameterNode)
     End Sub
 
     ''' <summary>

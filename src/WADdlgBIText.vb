@@ -57,7 +57,7 @@ Public Class WADdlgBIText
         BEXTEXT = 4
     End Enum
 
-    Private Sub WADfrmCommandWizard_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub WADdlgBIText_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         '-----------------------------------------------------------
         '   Button Text
@@ -141,7 +141,7 @@ Public Class WADdlgBIText
 
     Public Sub SetParentNode(ByVal iParentNode As XmlElement, ByVal iReusableWebItemName As String)
 
-        Dim errCount As XmlNodeList
+        Dim lTextNodes As XmlNodeList
         If iReusableWebItemName IsNot Nothing Then
             Dim reusableWebItem As WebLibItem
             reusableWebItem = WebLibItemFactory.GetReusableWebItem(iReusableWebItemName)
@@ -185,12 +185,12 @@ Public Class WADdlgBIText
         If Communication.CommunicationFactory.Connected Then
         End If
         ' At most one bi:text child is expected.
-        errCount = mParentNode.SelectNodes("./bi:text", BINamespaceManager.xmlnsmgr)
-        Log.Debug.Assert(((errCount Is Nothing OrElse errCount.Count = 0) OrElse errCount.Count = 1), "No information provided", "")
+        lTextNodes = mParentNode.SelectNodes("./bi:text", BINamespaceManager.xmlnsmgr)
+        Log.Debug.Assert(((lTextNodes Is Nothing OrElse lTextNodes.Count = 0) OrElse lTextNodes.Count = 1), "No information provided", "")
         ' A value attribute takes precedence even if a bi:text child exists. A parent with neither
         ' is treated as empty local text.
         If mParentNode.HasAttribute("value") OrElse _
-            (errCount Is Nothing OrElse errCount.Count = 0) Then
+            (lTextNodes Is Nothing OrElse lTextNodes.Count = 0) Then
             Me.rbnDirectText.Checked = True
             Me.txtOrig.Text = mParentNode.GetAttribute("value")
             txtDirect.Text = mParentNode.GetAttribute("value")
@@ -198,7 +198,7 @@ Public Class WADdlgBIText
         End If
 
         ' Kept so CommitNode reuses and rewrites this element instead of creating a new one.
-        mbiTextNode = CType(errCount.Item(0), XmlElement)
+        mbiTextNode = CType(lTextNodes.Item(0), XmlElement)
 
         ' Attribute precedence when reading is program, bextextkey, localkey, value.
         If mbiTextNode.HasAttribute("program") Then
@@ -234,23 +234,23 @@ Public Class WADdlgBIText
     ''' </summary>
     Private Sub UpdateComboBoxWithActualTexts()
         TextsInThisLanguage = WADStatics.New_TMPLTEXTTABLE()
-        Dim IsCurrentLanguage As String = LangConversion.Convert2to1(WADStatics.CurrentISOLang)
+        Dim curLanguage As String = LangConversion.Convert2to1(WADStatics.CurrentISOLang)
         For Each cBaseRow As LOCALTEXTRow In MyTextsArray
-            Dim curLangRow As LOCALTEXTRow = CType( _
+            Dim curKeyRow As LOCALTEXTRow = CType( _
                 BExCommonData.SelectSingleRow(MyTextsArray, _
                     "KEY='" & cBaseRow.KEY & "'"), LOCALTEXTRow)
 
-            Dim curImportableRow As LOCALTEXTRow = CType( _
+            Dim curLangRow As LOCALTEXTRow = CType( _
                 BExCommonData.SelectSingleRow(MyTextsArray, _
                     "KEY='" & cBaseRow.KEY & "' AND LANG='" & LangConversion.Convert2to1(WADStatics.CurrentISOLang) & "'"), _
                                     LOCALTEXTRow)
-            ' curLangRow filters on cBaseRow's own key, so it matches at least cBaseRow itself.
-            If Not curImportableRow Is Nothing AndAlso Not curLangRow Is Nothing Then
-                If cBaseRow.LANG = IsCurrentLanguage Then
+            ' curKeyRow filters on cBaseRow's own key, so it matches at least cBaseRow itself.
+            If Not curLangRow Is Nothing AndAlso Not curKeyRow Is Nothing Then
+                If cBaseRow.LANG = curLanguage Then
                     TextsInThisLanguage.AddLOCALTEXTRow( _
                         cBaseRow.KEY, cBaseRow.LANG, cBaseRow._TEXT, cBaseRow.KEY_N_TEXT)
                 End If
-            ElseIf curImportableRow Is Nothing AndAlso Not curLangRow Is Nothing Then
+            ElseIf curLangRow Is Nothing AndAlso Not curKeyRow Is Nothing Then
                 Dim curDisplayString As String = ""
                 curDisplayString = "%NO_TRANS% " + WADR3Text.WADText("X11", "Translation in this language Missing! Keep the prefix if you do not want to translate it!")
                 For Each crow As LOCALTEXTRow In MyTextsArray
@@ -729,7 +729,7 @@ Public Class WADdlgBIText
                 LOCALTEXTRow)
 
         If cTextRow Is Nothing Then
-            Dim IsCurrentLanguage As String = LangConversion.Convert2to1(WADStatics.CurrentISOLang)
+            Dim curLanguage As String = LangConversion.Convert2to1(WADStatics.CurrentISOLang)
 
             Dim cRow As LOCALTEXTRow
             ' An empty key means nothing is selected. The placeholder is then built but not shown.

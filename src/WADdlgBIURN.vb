@@ -134,8 +134,7 @@ Public Class WADdlgBIURN
                 mParentNode.SetAttribute("value", txtURLDirect.Text)
                 removeAllChildren(mParentNode)
             Case BIURNType.MIME
-                Dim s As String = txtMime.Text
-                mParentNode.SetAttribute("value", s)
+                mParentNode.SetAttribute("value", txtMime.Text)
                 removeAllChildren(mParentNode)
             Case BIURNType.CMD
                 ' The command children are edited in place on mParentNode by btnEditCommand, so
@@ -235,12 +234,12 @@ Public Class WADdlgBIURN
         End If
 
         'create tmp node
-        Dim lING As XmlElement
+        Dim lParamNode As XmlElement
         Dim lTextNode As XmlElement = Nothing
         Log.Debug.Assert(cURNText = String.Empty OrElse Not (cURNText.StartsWith("<bi:attribute") OrElse cURNText.StartsWith("sapbwpa")), "No information provided")
 
-        lING = iDoc.CreateElement("bi", "param", "http://xml.sap.com/2005/01/bi/wad/bisp")
-        lING.SetAttribute("name", "CAPTION")
+        lParamNode = iDoc.CreateElement("bi", "param", "http://xml.sap.com/2005/01/bi/wad/bisp")
+        lParamNode.SetAttribute("name", "CAPTION")
 
         If Not cURNText = String.Empty Then
             Dim tmpdoc As New BExXMLDoc
@@ -262,21 +261,21 @@ Public Class WADdlgBIURN
 
 
         If Not lTextNode Is Nothing Then
-            ' The parsed node belongs to tmpdoc, so it must be imported into lING's document
+            ' The parsed node belongs to tmpdoc, so it must be imported into lParamNode's document
             ' before appending.
-            lING.AppendChild(lING.OwnerDocument.ImportNode(lTextNode, True))
+            lParamNode.AppendChild(lParamNode.OwnerDocument.ImportNode(lTextNode, True))
         Else
-            lING.SetAttribute("value", cURNText) 'this is wrong, but we need to know all ui
+            lParamNode.SetAttribute("value", cURNText) 'this is wrong, but we need to know all ui
         End If
 
         Dim lReturnNode As XmlElement = Nothing
 
-        If Run(iDoc, lReturnNode, lING, iParentForm) Then
+        If Run(iDoc, lReturnNode, lParamNode, iParentForm) Then
             'OK, now decide between command and text
-            If lING.HasAttribute("value") AndAlso lING.GetAttribute("value") <> String.Empty AndAlso lING.GetAttribute("value") <> "%NV%" Then
-                cURNText = lING.GetAttribute("value")
+            If lParamNode.HasAttribute("value") AndAlso lParamNode.GetAttribute("value") <> String.Empty AndAlso lParamNode.GetAttribute("value") <> "%NV%" Then
+                cURNText = lParamNode.GetAttribute("value")
             Else
-                lTextNode = getFirstElementChildNode(lING)
+                lTextNode = getFirstElementChildNode(lParamNode)
                 If lTextNode Is Nothing Then
                     cURNText = ""
                 Else

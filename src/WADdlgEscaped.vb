@@ -238,8 +238,7 @@ Public Class WADdlgEscaped
         ' is cut, so "<?xml version=""1.0""?>alert(1)" becomes "alert(1)".
         If iString.StartsWith("<?xml version=") Then
             Dim vIndex As Integer = iString.IndexOf(">"c)
-            Dim vString As String = iString.Substring(vIndex + 1, iString.Length - (vIndex + 1))
-            Return vString
+            Return iString.Substring(vIndex + 1, iString.Length - (vIndex + 1))
         End If
 
         Return iString

@@ -42,7 +42,7 @@ Public Class WADdlgFunctionName
 #Region "PRIVATE METHODS"
 #End Region
 #Region "EVENT HANDLERS"
-    Private Sub WADdlgEscaped_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub WADdlgFunctionName_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.btnOK.Text = WADR3Text.cOK
         Me.btnHelp.Text = WADR3Text.cHELP
         Me.btnCancel.Text = WADR3Text.cCANCEL
@@ -175,8 +175,7 @@ Public Class WADdlgFunctionName
             Return ""
         End If
         Log.Debug.Assert(lParams.Count = 1, "No information provided", "")
-        Dim lReturn As String = (CType(lParams.Item(0), XmlElement)).GetAttribute("value")
-        Return lReturn
+        Return (CType(lParams.Item(0), XmlElement)).GetAttribute("value")
     End Function
     Private Sub SetInputContent(ByVal iString As String)
         Me.ddSelectFunction.Text = iString

@@ -51,7 +51,7 @@ Partial Public Class WADdlgMaintainMItem
             Case "command"
                 Log.Trace.Fail("This dialog is only for Items")
                 txtItemDescription.Visible = True
-                Me.Text = WADR3Text.WADText("070", "Maintain Command &1 ", CType(MDItemNode.GetAttribute("type"), String))
+                Me.Text = WADR3Text.WADText("070", "Maintain Command &1 ", MDItemNode.GetAttribute("type"))
                 btnBack.Visible = True
             Case "item"
                 txtItemDescription.Visible = True
@@ -60,7 +60,7 @@ Partial Public Class WADdlgMaintainMItem
                 ' read.
                 If MDItemNode.HasAttribute("islibitem") Then
                     Me.Text = WADR3Text.WADText("096", "Edit Reusable Web Item")
-                    txtItemDescription.Text = CType(MDItemNode.GetAttribute("text"), String)
+                    txtItemDescription.Text = MDItemNode.GetAttribute("text")
                     txtTopDescription.Text = WADR3Text.WADText("820", "Assign the required values to the parameters.") & " " & _
                         WADR3Text.WADText("828", "To copy the default value, leave the entry as it is.") & " " & _
                         WADR3Text.WADText("927", "All changes will affect the Web Templates that contain Web Items based on this Reusable Web Item.")
@@ -75,15 +75,15 @@ Partial Public Class WADdlgMaintainMItem
                     txtTopDescription.Text = WADR3Text.WADText("820", "Assign the required values to the parameters.") & " " & _
                         WADR3Text.WADText("828", "To copy the default value, leave the entry as it is.")
                 End If
-                txtItemName.Text = CType(MDItemNode.GetAttribute("name"), String)
-                txtItemType.Text = CType(MDItemNode.GetAttribute("type"), String)
+                txtItemName.Text = MDItemNode.GetAttribute("name")
+                txtItemType.Text = MDItemNode.GetAttribute("type")
             Case "data_provider"
                 Log.Trace.Fail("This dialog is only for Items")
                 txtItemDescription.Visible = True
                 btnBack.Visible = False
                 Me.Text = WADR3Text.WADText("072", "Maintain Dataprovider &1 (&2) ", _
-                    CType(MDItemNode.GetAttribute("name"), String), _
-                    CType(MDItemNode.GetAttribute("type"), String))
+                    MDItemNode.GetAttribute("name"), _
+                    MDItemNode.GetAttribute("type"))
             Case Else
                 txtItemDescription.Visible = True
                 btnBack.Visible = True
@@ -282,7 +282,7 @@ Partial Public Class WADdlgMaintainMItem
         End If
         ' Without an element to edit there is nothing to show.
         If clTrans.MDItemNode Is Nothing Then Return False
-        If iParentNode IsNot Nothing Then clTrans.mXDOc = CType(iParentNode.OwnerDocument, XmlDocument)
+        If iParentNode IsNot Nothing Then clTrans.mXDOc = iParentNode.OwnerDocument
 
         Dim lResultCode As DialogResult = WADDialogStarter.ShowDialog(CType(clTrans, System.Windows.Forms.Form))
 

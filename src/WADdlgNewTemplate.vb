@@ -32,14 +32,11 @@ Partial Public Class WADdlgNewTemplate
             ) Then
             ' Skip the dialog only when the setting is on and the configured name passes
             ' IsLegalPatternTMPLName; otherwise the dialog is shown as usual.
-            Dim lTemplate As WebTemplate = Nothing
-
             'Create and return 
-            lTemplate = WebTemplateFactory.DefInstance.CreateNewPatternTMPLTemplate( _
+            Return WebTemplateFactory.DefInstance.CreateNewPatternTMPLTemplate( _
                 PubSettings.AppSettings.NewTemplateTypeName, _
                 WADWizTemplateShared.GetPatternVersion(PubSettings.AppSettings.NewTemplateTypeName), _
                 "", "")
-            Return lTemplate
         End If
 
         ' The Cancel button has DialogResult.Cancel set in the designer, so only an OK result
@@ -187,8 +184,6 @@ Partial Public Class WADdlgNewTemplate
         iCtlSelectLayout.LoadLeafImages = False
         iCtlSelectLayout.txtObjectInfo.Text = WADR3Text.WADText("X06", "Please select a Pattern or Web Template...")
 
-        Dim lret As Integer
-
         Dim lLongText As String = ""
         lLongText = WADR3Text.WADText("X07", "Select one of your favourites Patterns or Web Templates or one from all available Patterns or Web Templates.") _
                   & "  " & WADR3Text.WADText("X08", "Use the checkboxes in the tree to select the Patterns or Web Templates you want to have displayed in your favourite list.")
@@ -202,9 +197,7 @@ Partial Public Class WADdlgNewTemplate
         iCtlSelectLayout.DefaultView = System.Windows.Forms.View.SmallIcon
 
         ' Init runs after every property is set and its return code is passed through unchanged.
-        lret = iCtlSelectLayout.Init(Nothing, Resources.DialogConfigNewXDoc.DocumentElement)
-
-        Return lret
+        Return iCtlSelectLayout.Init(Nothing, Resources.DialogConfigNewXDoc.DocumentElement)
     End Function
 
     ''' <summary>
@@ -218,7 +211,7 @@ Partial Public Class WADdlgNewTemplate
         Me.Close() 
     End Sub
 
-    Private Sub ctlTemplateWizard_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
+    Private Sub frmNewTemplate_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
 
     End Sub
 
