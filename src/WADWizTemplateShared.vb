@@ -445,12 +445,12 @@ Public Class WADWizTemplateShared
             If sDlgPAths.ContainsKey(iTypeName) Then
                 Return DirectCast(sDlgPAths(iTypeName), Xml.XmlNode)
             End If
-            Dim l As String = ""
+            Dim lFileName As String = ""
             Try
-                l = BExFileServices.ResolveFilename(MakePatternTMPLDialogFileName(iTypeName))
-                If Not File.Exists(l) Then Return Nothing
+                lFileName = BExFileServices.ResolveFilename(MakePatternTMPLDialogFileName(iTypeName))
+                If Not File.Exists(lFileName) Then Return Nothing
                 Dim ldoc As Xml.XmlDocument = New BExXMLDoc
-                ldoc.Load(l)
+                ldoc.Load(lFileName)
                 ' Unlike the config lookups, the name is not uppercased, so it must match the
                 ' dialogpath name attribute in that file exactly, case included.
                 Dim lPatDP As Xml.XmlNode = ldoc.SelectSingleNode("//tw:dialogpath[@name='" & iTypeName & "']", wadconst.BINamespaceManager.xmlnsmgr)
@@ -460,19 +460,19 @@ Public Class WADWizTemplateShared
                 sDlgPAths.Add(iTypeName, lPatDP)
                 Return lPatDP
             Catch ex As Exception
-                Log.Debug.Exception("$ Error accessing file: " & l, ex)
+                Log.Debug.Exception("$ Error accessing file: " & lFileName, ex)
                 Return Nothing
             End Try
         Else
-            Dim l As String = ""
+            Dim lFileName As String = ""
             Try
-                l = BExFileServices.ResolveFilename(MakePatternTMPLDialogFileName(iTypeName))
-                If Not File.Exists(l) Then Log.Trace.Fail("requested file does not exist!", "") : Return Nothing
+                lFileName = BExFileServices.ResolveFilename(MakePatternTMPLDialogFileName(iTypeName))
+                If Not File.Exists(lFileName) Then Log.Trace.Fail("requested file does not exist!", "") : Return Nothing
                 Dim ldoc As Xml.XmlDocument = New BExXMLDoc
-                ldoc.Load(l)
+                ldoc.Load(lFileName)
                 Return ldoc.SelectSingleNode("//tw:dialogpath[@name='" & iTypeName & "']", wadconst.BINamespaceManager.xmlnsmgr)
             Catch ex As Exception
-                Log.Debug.Exception("$ Error accessing file: " & l, ex)
+                Log.Debug.Exception("$ Error accessing file: " & lFileName, ex)
                 Return Nothing
             End Try
         End If
@@ -484,9 +484,9 @@ Public Class WADWizTemplateShared
             Log.Debug.Fail("NO TYPE!", "")
         End If
         'find transform file
-        Dim l As String = ""
+        Dim lFileName As String = ""
         Try
-            l = BExFileServices.ResolveFilename(MakePatternTMPLTransformFileName(ltype))
+            lFileName = BExFileServices.ResolveFilename(MakePatternTMPLTransformFileName(ltype))
             Dim ldoc As Xml.XmlDocument = ResolvePatternTMPLTransform(ltype)
             ' Having no transform is a normal case: the initial patterns are stripped and True is
             ' returned, leaving TemplateType unchanged.
@@ -514,7 +514,7 @@ Public Class WADWizTemplateShared
             iTemplate.TemplateType = IWebTemplate.EnumTemplateType.Patternbased
             Return True
         Catch ex As Exception
-            Log.Debug.Exception("$ Error accessing file/Transforming file: " & l, ex)
+            Log.Debug.Exception("$ Error accessing file/Transforming file: " & lFileName, ex)
             Log.Trace.Exception(ex, Nothing)
             StripInitialPattern(iTemplate)
             Return False
@@ -531,9 +531,9 @@ Public Class WADWizTemplateShared
             Log.Debug.Fail("NO TYPE!", "")
         End If
         'find transform file
-        Dim l As String = ""
+        Dim lFileName As String = ""
         Try
-            l = BExFileServices.ResolveFilename(MakePatternTMPLTransformFileName(ltype))
+            lFileName = BExFileServices.ResolveFilename(MakePatternTMPLTransformFileName(ltype))
             Dim ldoc As Xml.XmlDocument = ResolvePatternTMPLTransform(ltype)
             If ldoc Is Nothing Then
                 ' in this case strip the initial pattern in the xml
@@ -554,7 +554,7 @@ Public Class WADWizTemplateShared
             BExFileServices.ExecuteBatchFN("notepad", ltemptextfilename, True, 5000)
             Return True
         Catch ex As Exception
-            Log.Debug.Exception("$ Error accessing file/Transforming file: " & l, ex)
+            Log.Debug.Exception("$ Error accessing file/Transforming file: " & lFileName, ex)
             Log.Trace.Exception(ex, Nothing)
             StripInitialPattern(iTemplate)
             Return False
@@ -564,13 +564,13 @@ Public Class WADWizTemplateShared
     Private Shared Function ResolvePatternTMPLTransform(ByVal iTypeName As String) As Xml.XmlDocument
         ' try blob first before disc
         Dim lsFName As String
-        Dim ldeCe As wadConst.WADcMetadata.MITEMDataEntry
-        ldeCe = WADcMetadata.getItemData(iTypeName, "PTT", -1)
+        Dim lDataEntry As wadConst.WADcMetadata.MITEMDataEntry
+        lDataEntry = WADcMetadata.getItemData(iTypeName, "PTT", -1)
         Dim lAlwaysReload As Boolean = Common.BExRegistryServices.RegistryGetBool("WAD", "AlwaysReloadThePatternWizardFile", False)
         ' A metadata PTT entry wins over the disk file unless the registry flag is set. A
         ' malformed entry is logged, and the disk file is tried next.
-        If Not ldeCe Is Nothing And Not lAlwaysReload Then
-            Dim lxml As String = ldeCe.Data
+        If Not lDataEntry Is Nothing And Not lAlwaysReload Then
+            Dim lxml As String = lDataEntry.Data
             Try
                 Dim ldoc As New BExXMLDoc
                 ldoc.LoadXml(lxml)

@@ -245,28 +245,28 @@ Partial Public Class WADctlEditViewTemplateWizard
         SetBWTWizRootDir(oMyTemplate.CWTypeName)
         ' Steps are looked up by their @number attribute, not by position, so the configuration
         ' must number them 1..N without gaps for the step count and the lookup to agree. Past the
-        ' last step or at a gap llistNode is Nothing, which the checks below handle.
-        Dim llistNode As XmlNode = WADWizTemplateShared.DialogPathNode(oMyTemplate.CWTypeName).SelectSingleNode("./tw:step[@number=" + mCurrentStep.ToString() + "]", BINamespaceManager.xmlnsmgr)
+        ' last step or at a gap lStepNode is Nothing, which the checks below handle.
+        Dim lStepNode As XmlNode = WADWizTemplateShared.DialogPathNode(oMyTemplate.CWTypeName).SelectSingleNode("./tw:step[@number=" + mCurrentStep.ToString() + "]", BINamespaceManager.xmlnsmgr)
         Dim lSteps As XmlNodeList = WADWizTemplateShared.DialogPathNode(oMyTemplate.CWTypeName).SelectNodes("./tw:step", BINamespaceManager.xmlnsmgr)
         Dim lname As String = ""
-        Dim lname1 As XmlNode = llistNode?.SelectSingleNode("./tw:stepname", BINamespaceManager.xmlnsmgr)
-        If Not lname1 Is Nothing Then
-            lname = BExTextPool.BWTextReport(BExXMLShared.ParseAttrStringVal(lname1, "TEXTPROGRAM", ""), BExXMLShared.ParseAttrStringVal(lname1, "TEXTKEY", ""), BExXMLShared.ParseAttrStringVal(lname1, "CaPTION", ""))
+        Dim lNameNode As XmlNode = lStepNode?.SelectSingleNode("./tw:stepname", BINamespaceManager.xmlnsmgr)
+        If Not lNameNode Is Nothing Then
+            lname = BExTextPool.BWTextReport(BExXMLShared.ParseAttrStringVal(lNameNode, "TEXTPROGRAM", ""), BExXMLShared.ParseAttrStringVal(lNameNode, "TEXTKEY", ""), BExXMLShared.ParseAttrStringVal(lNameNode, "CaPTION", ""))
         Else
             Log.Trace.Fail("Step " + mCurrentStep.ToString() + " does not have name. Use child XML: step/stepname[@program='' @key='']", "")
         End If
         Dim lDesc As String = ""
-        Dim ldesc1 As XmlNode = llistNode?.SelectSingleNode("./tw:stepdesc", BINamespaceManager.xmlnsmgr)
-        If Not ldesc1 Is Nothing Then
-            lDesc = BExTextPool.BWTextReport(BExXMLShared.ParseAttrStringVal(ldesc1, "TEXTPROGRAM", ""), BExXMLShared.ParseAttrStringVal(ldesc1, "TEXTKEY", ""), BExXMLShared.ParseAttrStringVal(ldesc1, "CaPTION", ""))
+        Dim lDescNode As XmlNode = lStepNode?.SelectSingleNode("./tw:stepdesc", BINamespaceManager.xmlnsmgr)
+        If Not lDescNode Is Nothing Then
+            lDesc = BExTextPool.BWTextReport(BExXMLShared.ParseAttrStringVal(lDescNode, "TEXTPROGRAM", ""), BExXMLShared.ParseAttrStringVal(lDescNode, "TEXTKEY", ""), BExXMLShared.ParseAttrStringVal(lDescNode, "CaPTION", ""))
         Else
             Log.Trace.Fail("Step " + mCurrentStep.ToString() + " does not have descriptiion. Use child XML: step/stepdesc[@program='' @key='']", "")
         End If
 
         Dim lDesc2 As String = ""
-        Dim ldesc22 As XmlNode = llistNode?.SelectSingleNode("./tw:stepdesc2", BINamespaceManager.xmlnsmgr)
-        If Not ldesc22 Is Nothing Then
-            lDesc2 = BExTextPool.BWTextReport(BExXMLShared.ParseAttrStringVal(ldesc22, "TEXTPROGRAM", ""), BExXMLShared.ParseAttrStringVal(ldesc22, "TEXTKEY", ""), BExXMLShared.ParseAttrStringVal(ldesc22, "CaPTION", ""))
+        Dim lDesc2Node As XmlNode = lStepNode?.SelectSingleNode("./tw:stepdesc2", BINamespaceManager.xmlnsmgr)
+        If Not lDesc2Node Is Nothing Then
+            lDesc2 = BExTextPool.BWTextReport(BExXMLShared.ParseAttrStringVal(lDesc2Node, "TEXTPROGRAM", ""), BExXMLShared.ParseAttrStringVal(lDesc2Node, "TEXTKEY", ""), BExXMLShared.ParseAttrStringVal(lDesc2Node, "CaPTION", ""))
         End If
 
         ' The title is set before the past-end check, so the header always shows the current and
@@ -279,22 +279,22 @@ Partial Public Class WADctlEditViewTemplateWizard
             btnFinish_Click(Nothing, Nothing)
             Exit Sub
         End If
-        If llistNode Is Nothing Then
+        If lStepNode Is Nothing Then
             Log.Debug.Assert(False, "No information provided", "")
             Log.Push("$ No Dialogpath for " + oMyTemplate.CWTypeName + " in current configuration file " + Microsoft.VisualBasic.ChrW(13) + Microsoft.VisualBasic.ChrW(10) + WADWizTemplateShared.AssemblyInfo())
             Message.MsgBox("Malformed Configuration file: No Dialogpath for " + oMyTemplate.CWTypeName + " in current configuration file " + Microsoft.VisualBasic.ChrW(13) + Microsoft.VisualBasic.ChrW(10) + WADWizTemplateShared.AssemblyInfo(), MsgBoxStyle.OkOnly, Nothing)
         End If
         ' A step counts as last either when flagged with last="true" or when its number equals the
         ' step count, so a flagged step can end the wizard early.
-        mOnLastPage = BExXMLShared.ParseAttrBoolVal(llistNode, "last", False)
+        mOnLastPage = BExXMLShared.ParseAttrBoolVal(lStepNode, "last", False)
         If mCurrentStep = lSteps.Count Then mOnLastPage = True
 
-        Dim lShowSave As Boolean = BExXMLShared.ParseAttrBoolVal(llistNode, "showsave", False)
+        Dim lShowSave As Boolean = BExXMLShared.ParseAttrBoolVal(lStepNode, "showsave", False)
 
         Dim lControl As String
 
         Try
-            lControl = CType(llistNode, System.Xml.XmlElement).GetAttribute("control")
+            lControl = CType(lStepNode, System.Xml.XmlElement).GetAttribute("control")
         Catch exGen As Exception
             Log.Debug.Assert(False, "No information provided", "")
             Log.Push("Malformed Configuration file: No @control for " + oMyTemplate.CWTypeName + " Step " + mCurrentStep.ToString() + " in current configuration file " + Microsoft.VisualBasic.ChrW(13) + Microsoft.VisualBasic.ChrW(10) + WADWizTemplateShared.AssemblyInfo())
@@ -311,7 +311,7 @@ Partial Public Class WADctlEditViewTemplateWizard
             Exit Sub
         End If
         lNewControl.Visible = False
-        lNewControl.Init(oMyTemplate, llistNode)
+        lNewControl.Init(oMyTemplate, lStepNode)
         ' showsave offers Save As only for templates that already exist; new templates get no save
         ' button on that step.
         If lShowSave Then
@@ -332,7 +332,7 @@ Partial Public Class WADctlEditViewTemplateWizard
         ' now here is the place to make CurrentControl visible
         CurrentControl = lNewControl
         ' Only the presence of the validation attribute matters; its value is not read.
-        If DirectCast(llistNode, System.Xml.XmlElement).HasAttribute("validation") Then
+        If DirectCast(lStepNode, System.Xml.XmlElement).HasAttribute("validation") Then
             btnValidate.Visible = True
         Else
             btnValidate.Visible = False
@@ -382,7 +382,7 @@ Partial Public Class WADctlEditViewTemplateWizard
     ''' failure. The pane is re-initialised per step via Init with that step's node.
     ''' </summary>
     Public Function GetCWControl(ByVal iName As String) As WADCWControl
-        Dim lDefaultTemplate As WADCWControl = Nothing
+        Dim lCWControl As WADCWControl = Nothing
         If Not CONFIGURABLEPANE Is Nothing Then
             If Not CONFIGURABLEPANE.Name = iName Then Log.Debug.Fail("No foreign controls", "")
             Return CONFIGURABLEPANE
@@ -390,7 +390,7 @@ Partial Public Class WADctlEditViewTemplateWizard
         Else
             Log.Debug.Fail("Not created!?", "")
         End If
-        Return lDefaultTemplate
+        Return lCWControl
 
     End Function
 
@@ -425,20 +425,20 @@ Partial Public Class WADctlEditViewTemplateWizard
         End Try
     End Function
 
-    Public Function CreateCWControl(ByVal lctl As String) As WADCWControl
+    Public Function CreateCWControl(ByVal iName As String) As WADCWControl
         ' We are not creating a control. We keep the sam ereference 
         ' as a class information. We cannot check preconditions.
         ' LIMITATIONS:NO CONTAINERS !!!! NOT YET !
         Me.SuspendLayout()
-        Dim lDefaultTemplate As WADCWControl = Nothing
-        Dim lName As String = lctl.ToUpper()
+        Dim lCWControl As WADCWControl = Nothing
+        Dim lName As String = iName.ToUpper()
         If lName = "ConfigurablePane".ToUpper() Then
 
         Else
             Log.Trace.Fail("NO OTHER CONTROLS", "")
         End If
         Me.ResumeLayout(False)
-        Return lDefaultTemplate
+        Return lCWControl
     End Function
     Private Sub RegisterCWControlBase(ByVal iParentForm As Control)
         Dim lCtrl As Control

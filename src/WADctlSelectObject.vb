@@ -165,13 +165,13 @@ Partial Friend Class WADctlSelectObject
     ''' Must be set before Init. It decides which base images are registered and whether
     ''' LargeIcon view is allowed.
     ''' </summary>
-    Dim prpLoadLeavImages As Boolean = True
+    Dim mLoadLeafImages As Boolean = True
     Public Property LoadLeafImages() As Boolean
         Get
-            Return prpLoadLeavImages
+            Return mLoadLeafImages
         End Get
         Set(ByVal Value As Boolean)
-            prpLoadLeavImages = Value
+            mLoadLeafImages = Value
         End Set
     End Property
     Private Function FillLayouts(ByVal iNode As XmlElement) As Integer
@@ -320,7 +320,7 @@ Partial Friend Class WADctlSelectObject
         Dim result As ArrayList
         Dim keys As ICollection
         Dim sortedList, aList As ArrayList
-        Dim hsx As New Hashtable
+        Dim nodesByKey As New Hashtable
         Dim i As Integer
         Dim key As String
         Dim child As XmlNode
@@ -348,13 +348,13 @@ Partial Friend Class WADctlSelectObject
             End Select
             ' On a duplicate key only the first node is kept, and the later ones never reach
             ' the list. In mode 4, "AB"+"C" and "A"+"BC" produce the same key.
-            If Not hsx.ContainsKey(key) Then 'prototype: we should do something different here (if the elements are not the same we will get into trouble
-                hsx.Add(key, child)
+            If Not nodesByKey.ContainsKey(key) Then 'prototype: we should do something different here (if the elements are not the same we will get into trouble
+                nodesByKey.Add(key, child)
             Else
                 Log.Debug.Fail("could not add key " & key & " as it already exists.", "")
             End If
         Next
-        keys = hsx.Keys
+        keys = nodesByKey.Keys
         aList = New ArrayList
         For Each key In keys
             aList.Add(key)
@@ -365,7 +365,7 @@ Partial Friend Class WADctlSelectObject
         size = aList.Count - 1
         For i = 0 To size
             key = CType(aList(i), String)
-            child = CType(hsx.Item(key), XmlNode)
+            child = CType(nodesByKey.Item(key), XmlNode)
             sortedList.Add(child)
         Next
         Return sortedList
