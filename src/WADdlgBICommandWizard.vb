@@ -356,19 +356,19 @@ Public Class WADdlgBICommandWizard
     ''' Copies the edited clone into the original node in place, so references to the original stay
     ''' valid. Comparing OuterXml skips the align and the change event when nothing was edited.
     ''' </summary>
-    Public Shared Sub CommitNode(ByVal mOrigCommandNode As System.Xml.XmlElement, ByVal mCommandNode As System.Xml.XmlElement)
-        'Falls nichts gesetzt ist, muá der Knoten bereits vorher existiert haben
-        If mOrigCommandNode Is Nothing OrElse _
-            mCommandNode.OuterXml <> mOrigCommandNode.OuterXml Then
+    Public Shared Sub CommitNode(ByVal iOrigCommandNode As System.Xml.XmlElement, ByVal iCommandNode As System.Xml.XmlElement)
+        'Falls nichts gesetzt ist, muß der Knoten bereits vorher existiert haben
+        If iOrigCommandNode Is Nothing OrElse _
+            iCommandNode.OuterXml <> iOrigCommandNode.OuterXml Then
 
-            If mOrigCommandNode Is Nothing Then
+            If iOrigCommandNode Is Nothing Then
                 Log.Debug.Fail("NEVER", "")
-                mOrigCommandNode = mCommandNode
+                iOrigCommandNode = iCommandNode
                 Exit Sub
             End If
-            BExXMLShared.AlignElementAttributes(mOrigCommandNode, mCommandNode)
-            BExXMLShared.AlignChildren(mOrigCommandNode, mCommandNode)
-            RaiseAfterChangeEvent(mOrigCommandNode)
+            BExXMLShared.AlignElementAttributes(iOrigCommandNode, iCommandNode)
+            BExXMLShared.AlignChildren(iOrigCommandNode, iCommandNode)
+            RaiseAfterChangeEvent(iOrigCommandNode)
         End If
     End Sub
 
@@ -474,7 +474,7 @@ Public Class WADdlgBICommandWizard
         Log.Debug.Assert(cNode Is Nothing OrElse cNode.OwnerDocument Is iParentNode.OwnerDocument, _
                             "No information provided", "")
         Dim oDlg As WADdlgBICommandWizard
-        Dim mOrigCommandNode As System.Xml.XmlElement = cNode
+        Dim lOrigCommandNode As System.Xml.XmlElement = cNode
         ' When cNode is not the iIndex-th command child, the index is ignored. This matters only
         ' for new nodes, where -1 means append.
         If Not cNode Is Nothing And iIndex >= 0 Then
@@ -498,23 +498,23 @@ Public Class WADdlgBICommandWizard
         ' parent's document, or InsertBefore would reject them.
         oDlg.mXDoc = iParentNode.OwnerDocument
 
-        Dim mResultDlg As System.Windows.Forms.DialogResult = WADconst.WADDialogStarter.ShowDialog(oDlg, iParentForm, Nothing, Nothing)
+        WADconst.WADDialogStarter.ShowDialog(oDlg, iParentForm, Nothing, Nothing)
         Select Case oDlg.DialogResultCommand
             Case WADdlgCommandSequence.EnumCommandEditResult.Finished, WADdlgCommandSequence.EnumCommandEditResult.FinishedContinue
-                Dim mCommandNode As System.Xml.XmlElement = oDlg.CommandNode
-                Log.Trace.Assert(mCommandNode IsNot Nothing, "No information provided")
-                Log.Debug.Assert(WADsBIXDoc.isCommandNode(mCommandNode), "No information provided", "")
-                Log.Debug.Assert(BExXMLShared.isDistinctSubtreeNodes(iParentNode, mCommandNode), "No information provided", "")
-                If mOrigCommandNode IsNot Nothing Then
-                    Log.Debug.Assert(mOrigCommandNode IsNot mCommandNode, "No information provided", "")
-                    CommitNode(mOrigCommandNode, mCommandNode)
-                    cNode = mOrigCommandNode
+                Dim lCommandNode As System.Xml.XmlElement = oDlg.CommandNode
+                Log.Trace.Assert(lCommandNode IsNot Nothing, "No information provided")
+                Log.Debug.Assert(WADsBIXDoc.isCommandNode(lCommandNode), "No information provided", "")
+                Log.Debug.Assert(BExXMLShared.isDistinctSubtreeNodes(iParentNode, lCommandNode), "No information provided", "")
+                If lOrigCommandNode IsNot Nothing Then
+                    Log.Debug.Assert(lOrigCommandNode IsNot lCommandNode, "No information provided", "")
+                    CommitNode(lOrigCommandNode, lCommandNode)
+                    cNode = lOrigCommandNode
                 Else
                     ' An index beyond the number of command children falls back to appending.
                     If iIndex = -1 Or iIndex > WADsBIXDoc.countCommandChildren(iParentNode) Then
-                        cNode = CType(iParentNode.InsertBefore(mCommandNode, Nothing), System.Xml.XmlElement)
+                        cNode = CType(iParentNode.InsertBefore(lCommandNode, Nothing), System.Xml.XmlElement)
                     Else
-                        cNode = CType(iParentNode.InsertBefore(mCommandNode, WADsBIXDoc.getNthCommandChild(iParentNode, iIndex)), System.Xml.XmlElement)
+                        cNode = CType(iParentNode.InsertBefore(lCommandNode, WADsBIXDoc.getNthCommandChild(iParentNode, iIndex)), System.Xml.XmlElement)
                     End If
                     'delete the "old" value of the "Stand-alone command box" from the parent's command node
                     If iParentNode.HasAttribute("value") AndAlso iParentNode.GetAttribute("value") = "%NV%" Then iParentNode.RemoveAttribute("value")
@@ -540,8 +540,8 @@ Public Class WADdlgBICommandWizard
                 If cNode IsNot Nothing AndAlso cNode.ParentNode Is iParentNode Then
                     iParentNode.RemoveChild(cNode)
                 End If
-                If mOrigCommandNode IsNot Nothing AndAlso _
-                  mOrigCommandNode.ParentNode Is iParentNode Then iParentNode.RemoveChild(mOrigCommandNode)
+                If lOrigCommandNode IsNot Nothing AndAlso _
+                  lOrigCommandNode.ParentNode Is iParentNode Then iParentNode.RemoveChild(lOrigCommandNode)
                 Return WADdlgCommandSequence.EnumCommandEditResult.Deleted
             Case WADdlgCommandSequence.EnumCommandEditResult.Cancel
                 Return WADdlgCommandSequence.EnumCommandEditResult.Cancel

@@ -117,11 +117,11 @@ Public Class WADdlgFunctionName
         If Not Me.ParentNode Is Nothing Then
             ' The search starts at the document element, so every script item in the page is
             ' scanned, not just those under ParentNode.
-            Dim ExistingSprocs As XmlNodeList = ParentNode.OwnerDocument.DocumentElement.SelectNodes("//bi:item[@type=""SCRIPT_ITEM""]", BINamespaceManager.xmlnsmgr)
+            Dim lScriptItems As XmlNodeList = ParentNode.OwnerDocument.DocumentElement.SelectNodes("//bi:item[@type=""SCRIPT_ITEM""]", BINamespaceManager.xmlnsmgr)
 
-            If ExistingSprocs.Count > 0 Then
+            If lScriptItems.Count > 0 Then
                 ddSelectFunction.Enabled = True
-                For Each lNode As XmlNode In ExistingSprocs
+                For Each lNode As XmlNode In lScriptItems
                     If TypeOf lNode Is XmlElement Then
                         Dim lElement As XmlElement = lNode
                         Dim lClippedContent As String = GetUnescapedContentOfScriptItem(lElement)
