@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The InputFilter Interface will be used to match the triggers,
-''' call the file generator and analyze the regenerateed temp file
+''' call the file generator and analyze the regenerated temp file
 ''' Return a word vector really
 ''' </summary>
 ''' <remarks></remarks>

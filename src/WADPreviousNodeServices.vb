@@ -22,30 +22,30 @@ Public Class WADPreviousNodeServices
     ''' handled below.
     ''' </summary>
     Public Shared Function getBIPreviousElement(ByVal iNode As XmlElement) As XmlElement
-        Dim vBIConextElement As XmlElement = WADsBIXDoc.GetBIContextElement(CType(iNode, XmlNode), False)
+        Dim vBIContextElement As XmlElement = WADsBIXDoc.GetBIContextElement(CType(iNode, XmlNode), False)
 
-        If vBIConextElement Is Nothing Then Return Nothing
+        If vBIContextElement Is Nothing Then Return Nothing
 
         '/*Work over the context Node
 
-        Select Case vBIConextElement.LocalName
+        Select Case vBIContextElement.LocalName
             Case "command"
-                Dim vCommandType As String = vBIConextElement.GetAttribute("type")
+                Dim vCommandType As String = vBIContextElement.GetAttribute("type")
                 Return WADsMDItemMetaDataParameter.GetMDItemDefaultTree(vCommandType)
 
             Case "data_provider"
-                Dim vProviderType As String = vBIConextElement.GetAttribute("type")
+                Dim vProviderType As String = vBIContextElement.GetAttribute("type")
                 Return WADsMDItemMetaDataParameter.GetMDItemDefaultTree(vProviderType)
 
             Case "item"
-                Return WebLibItemFactory.getMergedPreviousNode(vBIConextElement)
+                Return WebLibItemFactory.getMergedPreviousNode(vBIContextElement)
 
             ' The command type is checked against its target item's type. If they differ and the
             ' command type passes hasAllMItem, the command's default tree is returned. Otherwise
             ' the target item is used.
             Case "cmd_item_parameters" '/*Get type from Command, get cp for target ...
-                Dim vItemCmdType As String = vBIConextElement.GetAttribute("type")
-                Dim vItemCmdNode As XmlElement = CType(vBIConextElement.ParentNode, XmlElement)
+                Dim vItemCmdType As String = vBIContextElement.GetAttribute("type")
+                Dim vItemCmdNode As XmlElement = CType(vBIContextElement.ParentNode, XmlElement)
                 Log.Debug.Assert(Not vItemCmdNode Is Nothing, "No information provided", "")
                 Dim vItemRefNode As XmlElement = WADsBIXDoc.Simple.getParameterNode(vItemCmdNode, "TARGET_ITEM_REF")
                 If Not vItemRefNode Is Nothing Then
@@ -78,8 +78,8 @@ Public Class WADPreviousNodeServices
             ' Same rules as cmd_item_parameters, but driven by TARGET_DATA_PROVIDER_REF and the
             ' target data provider.
             Case "cmd_data_provider_parameters" '/*Same
-                Dim vDPCmdType As String = vBIConextElement.GetAttribute("type")
-                Dim vDPCmdNode As XmlElement = CType(vBIConextElement.ParentNode, XmlElement)
+                Dim vDPCmdType As String = vBIContextElement.GetAttribute("type")
+                Dim vDPCmdNode As XmlElement = CType(vBIContextElement.ParentNode, XmlElement)
                 Log.Debug.Assert(Not vDPCmdNode Is Nothing, "No information provided", "")
                 Dim vDPRefNode As XmlElement = WADsBIXDoc.Simple.getParameterNode(vDPCmdNode, "TARGET_DATA_PROVIDER_REF")
                 If Not vDPRefNode Is Nothing Then
@@ -109,7 +109,7 @@ Public Class WADPreviousNodeServices
 
             ' An unrecognised context kind only raises a debug failure. Callers get Nothing, as
             ' when no context exists.
-            Case Else : Log.Debug.Fail("WHAT? " & vBIConextElement.LocalName, "")
+            Case Else : Log.Debug.Fail("WHAT? " & vBIContextElement.LocalName, "")
                 Return Nothing
         End Select
 

@@ -122,14 +122,14 @@ Public Class WADSelectorHost
             'calculate the virtual path if the context through which the call goes contains a wildcard '*'
             If lTriggerXmlElement.HasAttribute("forallinstances") AndAlso lTriggerXmlElement.GetAttribute("forallinstances").ToUpper.Equals("X") Then
                 If Not ConcreteParamInstance Is Nothing Then
-                    Dim relXPAth As String = ConcreteParamInstance.getParamXPathBelowContext()
+                    Dim relXPath As String = ConcreteParamInstance.getParamXPathBelowContext()
                     ' Strips every leading copy of exactly this literal prefix. Two stacked
                     ' copies in front of "bi:x" leave "bi:x". Any other leading segment stops
                     ' the loop and stays in the path.
-                    Do While relXPAth.StartsWith("bi:param[@name=""""]/")
-                        relXPAth = relXPAth.Substring("bi:param[@name=""""]/".Length)
+                    Do While relXPath.StartsWith("bi:param[@name=""""]/")
+                        relXPath = relXPath.Substring("bi:param[@name=""""]/".Length)
                     Loop
-                    lVirtualPath = relXPAth
+                    lVirtualPath = relXPath
                 Else
                     ' Without an instance lVirtualPath keeps its previous value, which is
                     ' Nothing on a newly built mapping, so no wildcard is reported.
