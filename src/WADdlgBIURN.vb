@@ -51,15 +51,15 @@ Public Class WADdlgBIURN
             ' "%NV%" is the marker CommitNode writes for a command, so it counts as no direct
             ' value.
             If (mParentNode.GetAttribute("value") <> String.Empty) AndAlso (mParentNode.GetAttribute("value") <> "%NV%") Then
-                Dim ii As String = mParentNode.GetAttribute("value")
+                Dim lValue As String = mParentNode.GetAttribute("value")
                 ' The prefix match ignores case. IndexOf is 0 here, so the whole value is kept,
                 ' prefix and casing included.
-                If ii.ToLower.StartsWith("bwmimerep:") Then
+                If lValue.ToLower.StartsWith("bwmimerep:") Then
                     rbnMime.Checked = True
-                    Me.txtMime.Text = ii.Substring(ii.ToLower.IndexOf("bwmimerep:"))
+                    Me.txtMime.Text = lValue.Substring(lValue.ToLower.IndexOf("bwmimerep:"))
                 Else
                     rbnURL.Checked = True
-                    txtURLDirect.Text = ii
+                    txtURLDirect.Text = lValue
                 End If
 
             Else
