@@ -708,7 +708,7 @@ Partial Public Class WADdlgCommandSequence
             lCmdDlg.ParentNode = iParentNode
             lCmdDlg.DialogResult = System.Windows.Forms.DialogResult.None
             System.Windows.Forms.Application.DoEvents()
-            Select Case WADDialogStarter.ShowDialog(CType(lCmdDlg, System.Windows.Forms.Form), iParentForm, Nothing, Nothing)
+            Select Case WADDialogStarter.ShowDialog(lCmdDlg, iParentForm, Nothing, Nothing)
                 Case System.Windows.Forms.DialogResult.Cancel : Return EnumCommandEditResult.Cancel
                 Case System.Windows.Forms.DialogResult.OK : Return EnumCommandEditResult.Finished
             End Select
@@ -843,7 +843,7 @@ Partial Public Class WADdlgCommandSequence
         lDlg.DialogResult = System.Windows.Forms.DialogResult.None
         System.Windows.Forms.Application.DoEvents()
         Dim lDlgResult As System.Windows.Forms.DialogResult
-        lDlgResult = WADDialogStarter.ShowDialog(CType(lDlg, System.Windows.Forms.Form), iParentForm, Nothing, Nothing)
+        lDlgResult = WADDialogStarter.ShowDialog(lDlg, iParentForm, Nothing, Nothing)
         lDlg.Dispose()
 
         ' The outcome is read from DialogCommandResult, not from the form's DialogResult. This

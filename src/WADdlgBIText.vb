@@ -531,7 +531,7 @@ Public Class WADdlgBIText
             End If
         End If
 
-        If WADDialogStarter.ShowDialog(CType(cfrmAWT, System.Windows.Forms.Form), _
+        If WADDialogStarter.ShowDialog(cfrmAWT, _
             iParentForm, _
                 Nothing, Nothing) = System.Windows.Forms.DialogResult.OK Then
             Return True

@@ -244,7 +244,7 @@ Partial Public Class WADdlgMaintainMItem
         ' path. Otherwise the event keeps this dialog reachable and it keeps receiving tag
         ' updates.
         AddHandler WebLibItemFactory.EventItemTagUpdated, AddressOf clTrans.ItemTagUpdated
-        Dim lResultCode As DialogResult = WADDialogStarter.ShowDialog(CType(clTrans, System.Windows.Forms.Form), iParentForm)
+        Dim lResultCode As DialogResult = WADDialogStarter.ShowDialog(clTrans, iParentForm)
         If lResultCode = DialogResult.OK Then
             ' MDItemNode returns the original element, so on OK the caller's reference still
             ' points to the node it passed in.
@@ -263,7 +263,7 @@ Partial Public Class WADdlgMaintainMItem
         clTrans.IsLibItem = True
         clTrans.btnBack.Visible = False
         clTrans.MDItemNode = cNode
-        Dim lResultCode As DialogResult = WADDialogStarter.ShowDialog(CType(clTrans, System.Windows.Forms.Form), iParentForm)
+        Dim lResultCode As DialogResult = WADDialogStarter.ShowDialog(clTrans, iParentForm)
         If lResultCode = DialogResult.OK Then
             cNode = clTrans.MDItemNode
             Return True
@@ -284,7 +284,7 @@ Partial Public Class WADdlgMaintainMItem
         If clTrans.MDItemNode Is Nothing Then Return False
         If iParentNode IsNot Nothing Then clTrans.mXDOc = iParentNode.OwnerDocument
 
-        Dim lResultCode As DialogResult = WADDialogStarter.ShowDialog(CType(clTrans, System.Windows.Forms.Form))
+        Dim lResultCode As DialogResult = WADDialogStarter.ShowDialog(clTrans)
 
         If lResultCode = DialogResult.OK Then
 

@@ -41,7 +41,7 @@ Partial Public Class WADdlgNewTemplate
 
         ' The Cancel button has DialogResult.Cancel set in the designer, so only an OK result
         ' hands back MyTemplate and every other result gives Nothing.
-        If (WADDialogStarter.ShowDialog(CType(sInstance, System.Windows.Forms.Form), iParentForm, Nothing, Nothing) = DialogResult.OK) Then
+        If (WADDialogStarter.ShowDialog(sInstance, iParentForm, Nothing, Nothing) = DialogResult.OK) Then
             Return sInstance.MyTemplate
         Else
             Return Nothing
