@@ -242,7 +242,7 @@ Public Class WADdlgBIText
 
             Dim curLangRow As LOCALTEXTRow = CType( _
                 BExCommonData.SelectSingleRow(MyTextsArray, _
-                    "KEY='" & cBaseRow.KEY & "' AND LANG='" & LangConversion.Convert2to1(WADStatics.CurrentISOLang) & "'"), _
+                    "KEY='" & cBaseRow.KEY & "' AND LANG='" & curLanguage & "'"), _
                                     LOCALTEXTRow)
             ' curKeyRow filters on cBaseRow's own key, so it matches at least cBaseRow itself.
             If Not curLangRow Is Nothing AndAlso Not curKeyRow Is Nothing Then
